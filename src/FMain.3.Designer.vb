@@ -1,0 +1,65 @@
+Partial Class FMain
+    Inherits System.Windows.Forms.Form
+
+
+    Friend WithEvents GrpdB As System.Windows.Forms.GroupBox
+    Friend WithEvents BtndBColor As System.Windows.Forms.Button
+    Friend WithEvents LbldBMax As System.Windows.Forms.Label
+    Friend WithEvents TxtdBMax As System.Windows.Forms.TextBox
+    Friend WithEvents ChkdBDrawHi As System.Windows.Forms.CheckBox
+    Friend WithEvents GrpCounts As System.Windows.Forms.GroupBox
+    Friend WithEvents BtnCtColor As System.Windows.Forms.Button
+    Friend WithEvents LblCtMax As System.Windows.Forms.Label
+    Friend WithEvents TxtCtMax As System.Windows.Forms.TextBox
+    Friend WithEvents ChkCtDrawHi As System.Windows.Forms.CheckBox
+    Friend WithEvents GrpDrawingType As System.Windows.Forms.GroupBox
+    Friend WithEvents RbDrawDot As System.Windows.Forms.RadioButton
+    Friend WithEvents RbDrawLine As System.Windows.Forms.RadioButton
+    Friend WithEvents GrpBackground As System.Windows.Forms.GroupBox
+    Friend WithEvents BtnBackColor As System.Windows.Forms.Button
+    Friend WithEvents BtnScaleColor As System.Windows.Forms.Button
+    Friend WithEvents TxtMaxTime As System.Windows.Forms.TextBox
+    Friend WithEvents ToolReadSetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolSaveSetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStorageSetting As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents CommunicationCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TimeTToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SensorSignalCheckSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LblString As System.Windows.Forms.Label
+    Friend WithEvents AutomaticAdjustmentAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents LblMSec As System.Windows.Forms.Label
+    Friend WithEvents ChkAmpDrawLo As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkEngDrawLo As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkRmsDrawLo As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkdBDrawLo As System.Windows.Forms.CheckBox
+    Friend WithEvents ChkCtDrawLo As System.Windows.Forms.CheckBox
+    Friend WithEvents GrpScreen As System.Windows.Forms.GroupBox
+    Friend WithEvents RbScreen2 As System.Windows.Forms.RadioButton
+    Friend WithEvents RbScreen1 As System.Windows.Forms.RadioButton
+    Friend WithEvents PicGraphLo As System.Windows.Forms.PictureBox
+    Friend WithEvents TouchSensorMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PegasusPlusPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LblLoggingMode As System.Windows.Forms.Label
+    Friend WithEvents cmbLoggingMode As System.Windows.Forms.ComboBox
+    Friend WithEvents LblSettingNo As System.Windows.Forms.Label
+    Friend WithEvents cmbSettingNo As System.Windows.Forms.ComboBox
+    Friend WithEvents pnlPlus As System.Windows.Forms.Panel
+    Friend WithEvents lblPlusIn0 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn7 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn6 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn5 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn4 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn3 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn2 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusIn1 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOutTitle As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOut7 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOut6 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOut5 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOut4 As System.Windows.Forms.Label
+    Friend WithEvents lblPlusOut3 As System.Windows.Forms.Label
+End Class
