@@ -7,7 +7,7 @@ Partial Public Class FMain
     ''' <summary>
     ''' If this is already True at load, culture detection is skipped and English is used.
     ''' </summary>
-    Dim LANG_ENGLISH As Boolean = False ' True:English False:Japanese
+    Public LANG_ENGLISH As Boolean = False ' True:English False:Japanese
 
     Public Sub New()
         InitializeComponent()
@@ -15,7 +15,7 @@ Partial Public Class FMain
 
 #Region "フォーム全体"
     Dim REFRESH_INTERVAL As Integer = 10
-    Dim messflag As Boolean = False
+    Public messflag As Boolean = False
     Private dtLastRequest As DateTime = DateTime.MinValue
     Private ColOn As Color = Color.LimeGreen
     Private ColOff As Color = Color.DimGray

@@ -116,7 +116,7 @@ Module mApp
     Public gAreaLo As Graphics
     Public gData(GRAPH_MAX) As Double
     Public YWorkData As Integer
-    Public XPos As Double
+    Public XPos As Single
 
 #End Region
 

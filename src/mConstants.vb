@@ -18,3 +18,10 @@ Public Enum ConnType
     USB
     LAN
 End Enum
+
+''' <summary>
+''' Unit types as mApp.TypeEO holds them; 0 is the type whose measuring state Conn keeps in StdState.
+''' </summary>
+Public Enum TYPE_EO
+    STANDARD = 0
+End Enum

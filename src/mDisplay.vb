@@ -310,7 +310,7 @@ Module mDisplay
     ''' sample is never drawn twice.
     ''' </summary>
     Public Sub GraphUpdate()
-        Dim mVal_int As Double
+        Dim mVal_int As Single
         Dim WidthMM As Integer
         Dim xsft As Double
         Dim dReduction As Integer          'データの間引き量
