@@ -173,6 +173,15 @@ Public MustInherit Class Conn
     End Sub
     ''' <summary>プロセスを停止する</summary>
     Public Sub StopProcess()
+        ' RunProcess makes mCts inside the task, so wait until the task has made it (or ended)
+        ' before asking Proc to stop, then wait for the loop to end.
+        Dim t As Task = mTask
+        If t Is Nothing Then Return
+        While mCts Is Nothing AndAlso Not t.IsCompleted
+            Threading.Thread.Sleep(1)
+        End While
+        mCts?.Cancel()
+        t.Wait()
     End Sub
     ''' <summary>プロセス処理</summary>
     ''' <param name="cts">停止要求通知用CancellationTokenSourceオブジェクト</param>

@@ -1,0 +1,48 @@
+#!/bin/bash
+# Starts COMPASS under Mono with the sensor-unit stand-in (stubs/UnitStandIn), after seeding the
+# settings folder so that the program talks to 127.0.0.1 only.
+#   ./start.sh [lan|usb] [stand-in options...]
+# lan (default): the stand-in listens on UDP 127.0.0.1:10342 and answers to 127.0.0.1:10343.
+# usb: socat makes the pty pair /dev/ttyUSB0 (the program's end) and /tmp/unit-tty (the unit's).
+# Lines typed into this terminal go to the stand-in (e.g. "errors 4", "inputs 129", "pio on").
+set -e
+ROOT=$(cd "$(dirname "$0")" && pwd)
+MODE=${1:-lan}
+[ $# -gt 0 ] && shift
+
+SETTINGS="$HOME/AESystem/COMPASS"
+VERSION="AE SYSTEM SUPPORT TOOL(PEGASUS) PARAMETER FILE 2025.06.04"
+CSV="$SETTINGS/pegasus_settings.csv"
+INI="$SETTINGS/appsettings.ini"
+mkdir -p "$SETTINGS"
+# A missing or damaged settings file is replaced by the program with defaults that hold another
+# address, so seed one first.
+if [ "$(head -n1 "$CSV" 2>/dev/null | tr -d '\r')" != "$VERSION" ] || ! grep -q '^PegasusAddress,' "$CSV"; then
+    printf '%s\r\nPegasusAddress,127.0.0.1\r\n' "$VERSION" > "$CSV"
+fi
+TYPE=1
+[ "$MODE" = usb ] && TYPE=0
+OTHER=$(grep -v -E '^(\[conn\]|(type|com|addr|port|myport)=)' "$INI" 2>/dev/null || true)
+printf '[conn]\ntype=%s\ncom=/dev/ttyUSB0\naddr=127.0.0.1\nport=10342\nmyport=10343\n%s\n' "$TYPE" "$OTHER" > "$INI"
+
+if [ -z "$DISPLAY" ]; then
+    Xvfb :99 -screen 0 1280x1024x24 >/dev/null 2>&1 &
+    XVFB=$!
+    export DISPLAY=:99
+    sleep 1
+fi
+
+UNIT="$ROOT/stubs/UnitStandIn/bin/Debug/net48/UnitStandIn.exe"
+if [ "$MODE" = usb ]; then
+    socat pty,raw,echo=0,link=/dev/ttyUSB0 pty,raw,echo=0,link=/tmp/unit-tty &
+    SOCAT=$!
+    sleep 1
+    mono "$UNIT" --tty /tmp/unit-tty "$@" 0<&0 &
+else
+    mono "$UNIT" --port 10342 --pc-addr 127.0.0.1 --pc-port 10343 "$@" 0<&0 &
+fi
+STANDIN=$!
+
+cd "$ROOT/src/bin/Debug/net48"
+MONO_IOMAP=all mono COMPASS.exe || true
+kill $STANDIN ${SOCAT:-} ${XVFB:-} 2>/dev/null || true

@@ -1,0 +1,72 @@
+Imports System.Threading
+
+' Helpers that drive the program's forms as a user would: on their own STA thread, with dialogs
+' answered when they open, and a settings folder seeded at 127.0.0.1.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+Friend Module Ui
+    Public Const FileVersion As String = "AE SYSTEM SUPPORT TOOL(PEGASUS) PARAMETER FILE 2025.06.04"
+
+    ''' <summary>Runs body on a new STA thread and rethrows what it throws.</summary>
+    Public Sub RunSta(body As Action)
+        Dim err As Exception = Nothing
+        Dim t As New Thread(Sub()
+                                Try
+                                    body()
+                                Catch ex As Exception
+                                    err = ex
+                                End Try
+                            End Sub)
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        t.Join()
+        If err IsNot Nothing Then Throw New Exception(err.Message, err)
+    End Sub
+
+    ''' <summary>Pumps messages until cond holds; False after timeoutMs.</summary>
+    Public Function WaitFor(cond As Func(Of Boolean), Optional timeoutMs As Integer = 5000) As Boolean
+        Dim sw = Stopwatch.StartNew()
+        While Not cond()
+            If sw.ElapsedMilliseconds > timeoutMs Then Return False
+            Application.DoEvents()
+            Thread.Sleep(5)
+        End While
+        Return True
+    End Function
+
+    ''' <summary>Each time a form of type T opens on this thread, act on it once.</summary>
+    Public Function OnDialog(Of T As Form)(act As Action(Of T)) As Windows.Forms.Timer
+        Dim seen As New HashSet(Of Form)
+        Dim tm As New Windows.Forms.Timer With {.Interval = 50}
+        AddHandler tm.Tick, Sub()
+                                For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+                                    If TypeOf f Is T AndAlso f.Visible AndAlso seen.Add(f) Then act(DirectCast(f, T))
+                                Next
+                            End Sub
+        tm.Start()
+        Return tm
+    End Function
+
+    ''' <summary>A fresh settings folder with the settings CSV and appsettings.ini, at 127.0.0.1.</summary>
+    Public Function SeedSettings(Optional csv As String = "", Optional ini As String = "") As String
+        Dim dir = Path.Combine(Path.GetTempPath(), "compass-test-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(dir, "data"))
+        File.WriteAllText(Path.Combine(dir, "pegasus_settings.csv"),
+            $"{FileVersion}{vbCrLf}PegasusAddress,127.0.0.1{vbCrLf}DataFolder,{Path.Combine(dir, "data")}{vbCrLf}{csv}")
+        File.WriteAllText(Path.Combine(dir, "appsettings.ini"),
+            $"[conn]{vbLf}type=1{vbLf}com=/dev/ttyNONE{vbLf}addr=127.0.0.1{vbLf}port=10442{vbLf}myport=10443{vbLf}{ini}")
+        COMPASS.mApp.DEFFOLDER = dir
+        Return dir
+    End Function
+
+    ''' <summary>Shows the program's main window as the start does, answering the type dialog.</summary>
+    Public Function StartMain(type As Integer) As COMPASS.FMain
+        Dim tm = OnDialog(Of COMPASS.FSelect)(Sub(f)
+                                                  If type = 0 Then f.btnUno.PerformClick() Else f.btnQuattro.PerformClick()
+                                              End Sub)
+        Dim m = COMPASS.My.MyProject.Forms.FMain
+        m.Show()
+        tm.Stop()
+        Return m
+    End Function
+End Module
