@@ -56,6 +56,7 @@ Friend Module Ui
         File.WriteAllText(Path.Combine(dir, "appsettings.ini"),
             $"[conn]{vbLf}type=1{vbLf}com=/dev/ttyNONE{vbLf}addr=127.0.0.1{vbLf}port=10442{vbLf}myport=10443{vbLf}{ini}")
         COMPASS.mApp.DEFFOLDER = dir
+        COMPASS.mApp.AppCulture = Globalization.CultureInfo.GetCultureInfo("en-US")
         Return dir
     End Function
 
@@ -69,4 +70,24 @@ Friend Module Ui
         tm.Stop()
         Return m
     End Function
+End Module
+
+Friend Module Raise
+    ''' <summary>Raises a control's event the way WinForms does, through its protected On... method.</summary>
+    Public Sub Fire(c As Control, onMethod As String, e As EventArgs)
+        GetType(Control).GetMethod(onMethod, Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic,
+                                   Nothing, {e.GetType()}, Nothing).Invoke(c, {e})
+    End Sub
+
+    ''' <summary>Types text into a box and leaves it.</summary>
+    Public Sub TypeAndLeave(t As TextBox, text As String)
+        t.Text = text
+        Fire(t, "OnLeave", EventArgs.Empty)
+    End Sub
+
+    ''' <summary>Types text into a box and presses Enter.</summary>
+    Public Sub TypeAndEnter(t As TextBox, text As String)
+        t.Text = text
+        Fire(t, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Enter))
+    End Sub
 End Module
