@@ -43,6 +43,11 @@ Module Program
     Private mUnit As Unit
     Private mUdp As UdpClient
     Private mPort As SerialPort
+    ' The serial link as streams: the SerialPort's BaseStream, or plain files on the device.
+    Private mSerIn As IO.Stream
+    Private mSerOut As IO.Stream
+    Private ReadOnly mSerChunks As New ConcurrentQueue(Of Byte())
+    Private mSerError As String = Nothing
     Private ReadOnly mStdin As New ConcurrentQueue(Of String)
     Private mQuit As Boolean = False
 
@@ -117,14 +122,13 @@ Module Program
                 mUnit.SendRaw = Sub(r As Byte()) SendUdp(r)
                 Log($"NOTE LAN: listening on 127.0.0.1:{unitPort}, sending to {mUnit.PcEndPoint()}")
             Else
-                mPort = New SerialPort(tty, 115200, Parity.None, 8, StopBits.One) With {
-                    .ReadTimeout = 100,
-                    .WriteTimeout = 1000
-                }
-                mPort.Open()
-                mPort.DiscardInBuffer()
-                mUnit.SendRaw = Sub(r As Byte()) mPort.Write(r, 0, r.Length)
-                Log($"NOTE USB: serving {tty} at 115200")
+                OpenSerial(tty)
+                mUnit.SendRaw = Sub(r As Byte())
+                                    mSerOut.Write(r, 0, r.Length)
+                                    mSerOut.Flush()
+                                End Sub
+                Dim serReader As New Thread(AddressOf ReadSerial) With {.IsBackground = True}
+                serReader.Start()
             End If
         Catch ex As Exception
             Console.Error.WriteLine("UnitStandIn: cannot open the link: " & ex.Message)
@@ -150,6 +154,7 @@ Module Program
         Finally
             If mUdp IsNot Nothing Then mUdp.Close()
             If mPort IsNot Nothing Then mPort.Close()
+            If mSerOut IsNot Nothing AndAlso mPort Is Nothing Then mSerOut.Close()
         End Try
         Return 0
     End Function
@@ -188,15 +193,12 @@ Module Program
     ''' with the check byte, and drop a byte when nothing fits.
     ''' </summary>
     Private Sub ReceiveSerial()
-        Dim n As Integer = mPort.BytesToRead
-        If n > 0 Then
-            Dim b(n - 1) As Byte
-            n = mPort.Read(b, 0, n)
-            For i As Integer = 0 To n - 1
-                mSerBuf.Add(b(i))
-            Next
+        If mSerError IsNot Nothing Then Throw New IO.IOException("serial link: " & mSerError)
+        Dim chunk() As Byte = Nothing
+        While mSerChunks.TryDequeue(chunk)
+            mSerBuf.AddRange(chunk)
             mIdle.Restart()
-        End If
+        End While
 
         While mSerBuf.Count > 0
             Dim f() As Byte = TakeFrame()
@@ -213,6 +215,55 @@ Module Program
             End If
             Exit While
         End While
+    End Sub
+
+    ''' <summary>
+    ''' Opens the serial device with SerialPort at 115200. Mono 6.8 cannot open a pseudo-terminal
+    ''' that way on current Linux kernels (setting DTR fails with "Inappropriate ioctl for device",
+    ''' mono/mono#21203), so the device is then opened as a plain file; socat has already made it
+    ''' raw, and a pty has no baud rate.
+    ''' </summary>
+    Private Sub OpenSerial(tty As String)
+        Try
+            mPort = New SerialPort(tty, 115200, Parity.None, 8, StopBits.One) With {
+                .ReadTimeout = 100,
+                .WriteTimeout = 1000
+            }
+            mPort.Open()
+            mPort.DiscardInBuffer()
+            mSerIn = mPort.BaseStream
+            mSerOut = mPort.BaseStream
+            Log($"NOTE USB: serving {tty} with SerialPort at 115200")
+        Catch ex As IO.IOException
+            mPort = Nothing
+            mSerIn = New IO.FileStream(tty, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.ReadWrite, 1)
+            mSerOut = New IO.FileStream(tty, IO.FileMode.Open, IO.FileAccess.Write, IO.FileShare.ReadWrite, 1)
+            Log($"NOTE USB: SerialPort.Open failed ({ex.Message}); serving {tty} as a plain file")
+        End Try
+    End Sub
+
+    ''' <summary>Reads the serial device on its own thread; the main loop takes the chunks.</summary>
+    Private Sub ReadSerial()
+        Dim b(4095) As Byte
+        Try
+            While True
+                Dim n As Integer
+                Try
+                    n = mSerIn.Read(b, 0, b.Length)
+                Catch ex As TimeoutException
+                    Continue While
+                End Try
+                If n <= 0 Then
+                    mSerError = "end of input"
+                    Return
+                End If
+                Dim chunk(n - 1) As Byte
+                Array.Copy(b, chunk, n)
+                mSerChunks.Enqueue(chunk)
+            End While
+        Catch ex As Exception
+            mSerError = ex.Message
+        End Try
     End Sub
 
     Private Function TakeFrame() As Byte()

@@ -91,3 +91,12 @@ Friend Module Raise
         Fire(t, "OnPreviewKeyDown", New PreviewKeyDownEventArgs(Keys.Enter))
     End Sub
 End Module
+
+Friend Module Dialogs
+    ''' <summary>Answers Mono's open or save file dialog with a path and its OK button.</summary>
+    Public Sub AnswerFileDialog(f As Form, fileName As String)
+        Dim box = f.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+        box.Text = fileName
+        f.Controls.OfType(Of Button)().First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+    End Sub
+End Module
