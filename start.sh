@@ -44,5 +44,9 @@ fi
 STANDIN=$!
 
 cd "$ROOT/src/bin/Debug/net48"
+if [ "$MODE" = usb ]; then
+    # The pty has no modem lines; the ptyserial stand-in lets Mono's SerialPort open it.
+    export LD_PRELOAD="$ROOT/stubs/ptyserial/bin/libptyserial.so"
+fi
 MONO_IOMAP=all mono COMPASS.exe || true
 kill $STANDIN ${SOCAT:-} ${XVFB:-} 2>/dev/null || true

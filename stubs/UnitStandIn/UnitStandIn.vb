@@ -1,5 +1,5 @@
 '===============================================================================
-' UnitStandIn: a stand-in for the acoustic-emission sensor unit ("Pegasus"), a device we
+' UnitStandIn: a stand-in for the acoustic-emission sensor unit, a device we
 ' do not have. It speaks the link protocol the COMPASS program uses (src/Conn.vb,
 ' src/ObserverApp.vb) over UDP or over a serial port, keeps the unit's state (settings
 ' blocks, clock, inputs, errors, measurement) and answers from that state.
@@ -9,7 +9,8 @@
 '   --pc-addr A       PC address the unit sends to, start value of COMM2 (default 127.0.0.1)
 '   --pc-port N       PC port the unit sends to, start value of COMM2 (default 10343)
 '   --tty PATH        serve the USB link on this serial device (e.g. /tmp/unit-tty, the
-'                     unit's end of a socat pty pair) at 115200 instead of UDP
+'                     unit's end of a socat pty pair) instead of UDP: SerialPort at 115200,
+'                     or the device opened as a file when Mono cannot open a pty
 '   --version N       firmware version: EC_ASK byte 13 and byte 31 of replies (default 1)
 '   --name TEXT       name in the EC_ASK reply, at most 14 characters (default STANDIN)
 '   --inputs N        the 8 input bits in EC_STATE byte 2 (default 0)
@@ -55,7 +56,7 @@ Module Program
     Private ReadOnly mSerBuf As New List(Of Byte)
     Private ReadOnly mIdle As Stopwatch = Stopwatch.StartNew()
 
-    ' Lengths of the frames the PC sends: most are 23 bytes, the start frame 13.
+    ' Command codes the PC sends (bit 7 cleared); its frames are 23 bytes, the start frame 13.
     Private ReadOnly KNOWN_CODES() As Byte = {&H6, &H7, &H8, &H20, &H30, &H50, &H52, &H60, &H62, &H64, &H66, &H70, &H72, &H73}
 
     Function Main(args() As String) As Integer
