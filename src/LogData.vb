@@ -129,6 +129,10 @@ Module LogData
         Catch
         End Try
         mLogFileTitle = $"{mLogFolder}\{mApp.FileHeader}{mApp.fSettingNo}-{mStartDate.ToString("yyyyMMdd")}-{mStartDate.ToString("HHmmss")}"
+        ' DisplayGraph writes its own summary at stop to SaveFolName & SaveFileTitle & "summary.csv",
+        ' beside this run's files and apart from the one SaveSummaryFile writes.
+        mApp.SaveFolName = mLogFolder
+        mApp.SaveFileTitle = mLogFileTitle.Substring(mLogFolder.Length) & "-"
         ' The second file of a run ends in _00002.csv.
         mLogFilePath = $"{mLogFileTitle}_{mCount:D5}.csv"
         mLogList = New List(Of String)

@@ -91,6 +91,13 @@ Module mDisplay
                                                  mFpga.GetDataStore(mdata)
                                          End Select
                                      End While
+                                     ' The answer to mFpga.requestPlus2 goes to Timer1_Tick, which shows
+                                     ' that preset in the main controls.
+                                     Dim plus2 As Byte() = Nothing
+                                     If mConn.GetResponse(pSys.EC_PLUS2, plus2) Then
+                                         pSys.Plus2Buf = plus2
+                                         pSys.Plus2Changed = True
+                                     End If
                                      ' Polled only while still Nothing, so the first threshold
                                      ' response is kept and later ones are ignored.
                                      If threshold Is Nothing AndAlso mConn.GetResponse(pSys.EC_THRES, threshold) Then
