@@ -60,6 +60,18 @@ Friend Class FakeUnit
         Return CByte(255 - (sum And &HFF))
     End Function
 
+    ''' <summary>One EC_MDATA reading as the unit streams it (interval index 1, gain 2, HPF 1, LPF 7).</summary>
+    Public Shared Function Data(amp As Integer, Optional preset As Byte = 0, Optional logging As Boolean = False,
+                                Optional energy As Long = 1000, Optional rms As Integer = 100, Optional counts As Integer = 7) As Byte()
+        Dim t = DateTime.Now
+        Dim f = Frame(&H74, CByte(t.Millisecond >> 8), CByte(t.Millisecond And &HFF), CByte(t.Second), CByte(t.Minute), CByte(t.Hour), preset,
+                      CByte(amp >> 8), CByte(amp And &HFF), 0, 0, CByte(energy >> 24), CByte((energy >> 16) And &HFF), CByte((energy >> 8) And &HFF), CByte(energy And &HFF),
+                      CByte(rms >> 8), CByte(rms And &HFF), 0, 0, 0, 0, CByte(counts >> 8), CByte(counts And &HFF),
+                      1, CByte(If(logging, &H10, 0)), 0, &H12, 0, &H71, 0, 1)
+        f(32) = CheckByte(f)
+        Return f
+    End Function
+
     ''' <summary>A 33-byte frame with the given code and bytes from offset 2.</summary>
     Public Shared Function Frame(code As Byte, ParamArray data As Byte()) As Byte()
         Dim f(32) As Byte

@@ -47,6 +47,16 @@ Friend Module Ui
         Return tm
     End Function
 
+    ''' <summary>Runs act once on this thread's message loop after ms milliseconds.</summary>
+    Public Sub After(ms As Integer, act As Action)
+        Dim tm As New Windows.Forms.Timer With {.Interval = ms}
+        AddHandler tm.Tick, Sub()
+                                tm.Stop()
+                                act()
+                            End Sub
+        tm.Start()
+    End Sub
+
     ''' <summary>A fresh settings folder with the settings CSV and appsettings.ini, at 127.0.0.1.</summary>
     Public Function SeedSettings(Optional csv As String = "", Optional ini As String = "") As String
         Dim dir = Path.Combine(Path.GetTempPath(), "compass-test-" & Guid.NewGuid().ToString("N"))
