@@ -508,12 +508,12 @@ Public Class FDownload
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
-        For i As Integer = 0 To 7
+        For i As Integer = 1 To 8
 
             Array.Clear(cmd, 0, cmd.Length)
             cmd(0) = mApp.pSys.EC_PLUS1
-            ' The channel number sent to the device is the loop index plus one, giving 1 to 8.
-            cmd(3) = CByte(i + 1)
+            ' The channel number sent to the device is the preset number, 1 to 8, as in sPlus.
+            cmd(3) = CByte(i)
             cmd(4) = CByte(mApp.sPlus(i).Thres1Data)
             cmd(6) = CByte(mApp.sPlus(i).Thres1Appr)
             cmd(7) = (mApp.sPlus(i).Thres1Value >> 24) And &HFF
@@ -547,8 +547,9 @@ Public Class FDownload
             ' and would otherwise go out with this command.
             Array.Clear(cmd, 0, cmd.Length)
             cmd(0) = mApp.pSys.EC_PLUS2
-            cmd(3) = CByte(i + 1)
-            cmd(4) = CByte(mApp.sPlus(i).Logging)
+            cmd(3) = CByte(i)
+            ' 0 means continuous logging, as LoadPlus reads it back.
+            cmd(4) = CByte(IIf(mApp.sPlus(i).LoggingMode = 1, mApp.sPlus(i).Logging, 0))
             cmd(5) = CByte(mApp.sPlus(i).TxInterval)
 
             '分担
@@ -561,7 +562,8 @@ Public Class FDownload
             ' Inverse of the load scaling: 50 * 127 / 99 = 64.1, which CByte rounds to 64, so a
             ' value read as 64 goes back unchanged.
             cmd(9) = CByte(mApp.sPlus(i).Threshold * 127 / 99)
-            cmd(10) = CByte(mApp.sPlus(i).Cross)
+            ' 1 for zero-cross counting and 3 for threshold counting, as LoadPlus reads it back.
+            cmd(10) = CByte(IIf(mApp.sPlus(i).Cross = mApp.CROSS_MODE.ZERO, 1, 3))
 
             cmd(11) = (mApp.sPlus(i).TouchCount >> 8) And &HFF
             cmd(12) = (mApp.sPlus(i).TouchCount >> 0) And &HFF
