@@ -8,8 +8,12 @@ Friend Module Ui
     Public Const FileVersion As String = "AE SYSTEM SUPPORT TOOL(PEGASUS) PARAMETER FILE 2025.06.04"
 
     ''' <summary>Runs body on a new STA thread and rethrows what it throws.</summary>
+    ''' <summary>What an OnDialog action threw; RunSta rethrows it.</summary>
+    Public DialogError As Exception
+
     Public Sub RunSta(body As Action)
         Dim err As Exception = Nothing
+        DialogError = Nothing
         Dim t As New Thread(Sub()
                                 Try
                                     body()
@@ -20,6 +24,7 @@ Friend Module Ui
         t.SetApartmentState(ApartmentState.STA)
         t.Start()
         t.Join()
+        If DialogError IsNot Nothing Then err = DialogError
         If err IsNot Nothing Then Throw New Exception(err.Message, err)
     End Sub
 
@@ -40,7 +45,14 @@ Friend Module Ui
         Dim tm As New Windows.Forms.Timer With {.Interval = 50}
         AddHandler tm.Tick, Sub()
                                 For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                    If TypeOf f Is T AndAlso f.Visible AndAlso seen.Add(f) Then act(DirectCast(f, T))
+                                    If TypeOf f Is T AndAlso f.Visible AndAlso seen.Add(f) Then
+                                        Try
+                                            act(DirectCast(f, T))
+                                        Catch ex As Exception
+                                            If DialogError Is Nothing Then DialogError = ex
+                                            f.Close()
+                                        End Try
+                                    End If
                                 Next
                             End Sub
         tm.Start()
