@@ -69,34 +69,38 @@ Public Class DialogTests
     Public Sub TimeIsWrittenAndReadAndAMissingAnswerIsReported()
         SeedSettings()
         Dim unit As New StandIn()
-        RunSta(Sub()
-                   Dim m = StartMain(0)
-                   Assert.True(Connected(m))
-                   Dim texts As New List(Of String)
-                   Dim msg = Messages(texts)
-                   Dim tm = OnDialog(Of FTime)(
-                       Sub(d)
-                           Assert.True(WaitFor(Function() d.LblSecond.Text.Length = 2))
-                           d.btnPcTime.PerformClick()
-                           Assert.True(WaitFor(Function() unit.Received("60-").Any()))
-                           Assert.Equal(DateTime.Now.Year Mod 100, unit.LastByte("60-", 15))
-                           d.txtYear.Text = "----"
-                           d.btnTimeRx.PerformClick()
-                           Assert.True(WaitFor(Function() d.txtYear.Text <> "----"))
-                           Assert.Equal(DateTime.Now.ToString("yyyy"), d.txtYear.Text)
-                           Assert.Equal(DateTime.Now.ToString("MM"), d.txtMonth.Text)
+        Try
+            RunSta(Sub()
+                       Dim m = StartMain(0)
+                       Assert.True(Connected(m))
+                       Dim texts As New List(Of String)
+                       Dim msg = Messages(texts)
+                       Dim tm = OnDialog(Of FTime)(
+                           Sub(d)
+                               Assert.True(WaitFor(Function() d.LblSecond.Text.Length = 2))
+                               d.btnPcTime.PerformClick()
+                               Assert.True(WaitFor(Function() unit.Received("60-").Any()))
+                               Assert.Equal(DateTime.Now.Year Mod 100, unit.LastByte("60-", 15))
+                               d.txtYear.Text = "----"
+                               d.btnTimeRx.PerformClick()
+                               Assert.True(WaitFor(Function() d.txtYear.Text <> "----"))
+                               Assert.Equal(DateTime.Now.ToString("yyyy"), d.txtYear.Text)
+                               Assert.Equal(DateTime.Now.ToString("MM"), d.txtMonth.Text)
 
-                           unit.Dispose()
-                           d.btnTimeRx.PerformClick()
-                           Assert.True(WaitFor(Function() texts.Count > 0, 3000))
-                           d.btnClose.PerformClick()
-                       End Sub)
-                   m.TimeTToolStripMenuItem.PerformClick()
-                   tm.Stop()
-                   msg.Stop()
-                   Assert.StartsWith("Communication with Pegasus failed.", texts.Single())
-                   m.Close()
-               End Sub)
+                               unit.Dispose()
+                               d.btnTimeRx.PerformClick()
+                               Assert.True(WaitFor(Function() texts.Count > 0, 3000))
+                               d.btnClose.PerformClick()
+                           End Sub)
+                       m.TimeTToolStripMenuItem.PerformClick()
+                       tm.Stop()
+                       msg.Stop()
+                       Assert.StartsWith("Communication with Pegasus failed.", texts.Single())
+                       m.Close()
+                   End Sub)
+        Finally
+            unit.Dispose()
+        End Try
     End Sub
 
     <Fact>
@@ -220,52 +224,56 @@ Public Class DialogTests
     Public Sub UploadThenDownloadKeepsEveryPresetInItsPlace()
         SeedSettings()
         Dim unit As New StandIn()
-        RunSta(Sub()
-                   Dim m = StartMain(1)
-                   Assert.True(Connected(m))
-                   For i = 1 To 8
-                       mApp.sPlus(i).Thres1Value = 1000 + i
-                       mApp.sPlus(i).Gain = i Mod 6
-                       mApp.sPlus(i).Cross = i Mod 2
-                       mApp.sPlus(i).LoggingMode = (i \ 2) Mod 2
-                       mApp.sPlus(i).Logging = 20 + i
-                   Next
-                   Dim port = mApp.pSys.PegasusPort
-                   Dim texts As New List(Of String)
-                   Dim msg = Messages(texts)
-                   Dim tm = OnDialog(Of FDownload)(Sub(d)
-                                                       d.btnSelectAll.PerformClick()
-                                                       d.btnDownload.PerformClick()
-                                                       d.BtnClose.PerformClick()
-                                                   End Sub)
-                   m.UploadToolStripMenuItem.PerformClick()
-                   Assert.Equal({"Upload completed"}, texts)
-                   Assert.Equal(1008, unit.Received("62-").Where(Function(f) f.Split("-"c)(3) = "08").Select(Function(f) Convert.ToInt32(String.Join("", f.Split("-"c).Skip(7).Take(4)), 16)).Single())
+        Try
+            RunSta(Sub()
+                       Dim m = StartMain(1)
+                       Assert.True(Connected(m))
+                       For i = 1 To 8
+                           mApp.sPlus(i).Thres1Value = 1000 + i
+                           mApp.sPlus(i).Gain = i Mod 6
+                           mApp.sPlus(i).Cross = i Mod 2
+                           mApp.sPlus(i).LoggingMode = (i \ 2) Mod 2
+                           mApp.sPlus(i).Logging = 20 + i
+                       Next
+                       Dim port = mApp.pSys.PegasusPort
+                       Dim texts As New List(Of String)
+                       Dim msg = Messages(texts)
+                       Dim tm = OnDialog(Of FDownload)(Sub(d)
+                                                           d.btnSelectAll.PerformClick()
+                                                           d.btnDownload.PerformClick()
+                                                           d.BtnClose.PerformClick()
+                                                       End Sub)
+                       m.UploadToolStripMenuItem.PerformClick()
+                       Assert.Equal({"Upload completed"}, texts)
+                       Assert.Equal(1008, unit.Received("62-").Where(Function(f) f.Split("-"c)(3) = "08").Select(Function(f) Convert.ToInt32(String.Join("", f.Split("-"c).Skip(7).Take(4)), 16)).Single())
 
-                   For i = 1 To 8
-                       mApp.sPlus(i).Thres1Value = 0
-                       mApp.sPlus(i).Gain = 0
-                       mApp.sPlus(i).Cross = 0
-                       mApp.sPlus(i).LoggingMode = 0
-                   Next
-                   mApp.pSys.PegasusPort = "0"
-                   m.DownloadToolStripMenuItem.PerformClick()
-                   Assert.Equal("Download completed", texts.Last())
-                   Assert.Equal(port, mApp.pSys.PegasusPort)
-                   For i = 1 To 8
-                       Assert.Equal(1000 + i, mApp.sPlus(i).Thres1Value)
-                       Assert.Equal(i Mod 6, mApp.sPlus(i).Gain)
-                       Assert.Equal(i Mod 2, mApp.sPlus(i).Cross)
-                       Assert.Equal((i \ 2) Mod 2, mApp.sPlus(i).LoggingMode)
-                   Next
+                       For i = 1 To 8
+                           mApp.sPlus(i).Thres1Value = 0
+                           mApp.sPlus(i).Gain = 0
+                           mApp.sPlus(i).Cross = 0
+                           mApp.sPlus(i).LoggingMode = 0
+                       Next
+                       mApp.pSys.PegasusPort = "0"
+                       m.DownloadToolStripMenuItem.PerformClick()
+                       Assert.Equal("Download completed", texts.Last())
+                       Assert.Equal(port, mApp.pSys.PegasusPort)
+                       For i = 1 To 8
+                           Assert.Equal(1000 + i, mApp.sPlus(i).Thres1Value)
+                           Assert.Equal(i Mod 6, mApp.sPlus(i).Gain)
+                           Assert.Equal(i Mod 2, mApp.sPlus(i).Cross)
+                           Assert.Equal((i \ 2) Mod 2, mApp.sPlus(i).LoggingMode)
+                       Next
 
-                   unit.Dispose()
-                   texts.Clear()
-                   m.DownloadToolStripMenuItem.PerformClick()
-                   Assert.Empty(texts)
-                   tm.Stop()
-                   msg.Stop()
-                   m.Close()
-               End Sub)
+                       unit.Dispose()
+                       texts.Clear()
+                       m.DownloadToolStripMenuItem.PerformClick()
+                       Assert.Empty(texts)
+                       tm.Stop()
+                       msg.Stop()
+                       m.Close()
+                   End Sub)
+        Finally
+            unit.Dispose()
+        End Try
     End Sub
 End Class
