@@ -54,8 +54,9 @@ Public Class ConnLan
 
     Protected Overrides Function Send(buf() As Byte) As Boolean
         If Not IsOpen Then Return False
-        Dim remoteAddr = CType(mSendClient.Client.RemoteEndPoint, System.Net.IPEndPoint).Address.ToString()
-        If remoteAddr <> Me.IpAddr OrElse CType(mSendClient.Client.RemoteEndPoint, System.Net.IPEndPoint).Port <> SendPort OrElse mLocalEP.Port <> RecvPort Then
+        Dim remoteEP = CType(mSendClient.Client.RemoteEndPoint, System.Net.IPEndPoint)
+        Dim remoteAddr = remoteEP.Address.ToString()
+        If remoteAddr <> Me.IpAddr OrElse remoteEP.Port <> SendPort OrElse mLocalEP.Port <> RecvPort Then
             If Not Open() Then Return False
         End If
         Try

@@ -10,21 +10,30 @@ Public Class DialogTests
                                      End Sub)
     End Function
 
-    Private Shared Function Connected(m As FMain) As Boolean
-        Return WaitFor(Function() m.lblFwVersion.Text.StartsWith("ver."), 10000)
+    ''' <summary>Starts the main window and waits until the link to the unit is up.</summary>
+    Private Shared Function StartConnected(type As Integer) As FMain
+        Dim m = StartMain(type)
+        Assert.True(WaitFor(Function() m.lblFwVersion.Text.StartsWith("ver."), 10000))
+        Return m
     End Function
+
+    ''' <summary>Opens a dialog from its menu item and acts on it while it is shown.</summary>
+    Private Shared Sub Through(Of T As Form)(item As ToolStripMenuItem, act As Action(Of T))
+        Dim tm = OnDialog(Of T)(act)
+        item.PerformClick()
+        tm.Stop()
+    End Sub
 
     <Fact>
     Public Sub CommunicationChecksAppliesConfirmsAndWrites()
         SeedSettings()
         Using unit As New StandIn()
             RunSta(Sub()
-                       Dim m = StartMain(1)
-                       Assert.True(Connected(m))
+                       Dim m = StartConnected(1)
                        Dim texts As New List(Of String)
                        Dim cancel = True
                        Dim msg = Messages(texts, Function() cancel)
-                       Dim tm = OnDialog(Of FCommunication)(
+                       Through(Of FCommunication)(m.CommunicationCToolStripMenuItem,
                            Sub(d)
                                Assert.NotEmpty(d.CmbCom.Items)
                                d.RbConnUsb.Checked = True
@@ -56,8 +65,6 @@ Public Class DialogTests
                                Assert.Equal(10500, unit.LastByte("50-", 18) * 256 + unit.LastByte("50-", 19))
                                d.BtnClose.PerformClick()
                            End Sub)
-                       m.CommunicationCToolStripMenuItem.PerformClick()
-                       tm.Stop()
                        msg.Stop()
                        Assert.Equal("10500", mApp.pSys.PegasusPort)
                        m.Close()
@@ -71,11 +78,10 @@ Public Class DialogTests
         Dim unit As New StandIn()
         Try
             RunSta(Sub()
-                       Dim m = StartMain(0)
-                       Assert.True(Connected(m))
+                       Dim m = StartConnected(0)
                        Dim texts As New List(Of String)
                        Dim msg = Messages(texts)
-                       Dim tm = OnDialog(Of FTime)(
+                       Through(Of FTime)(m.TimeTToolStripMenuItem,
                            Sub(d)
                                Assert.True(WaitFor(Function() d.LblSecond.Text.Length = 2))
                                d.btnPcTime.PerformClick()
@@ -92,8 +98,6 @@ Public Class DialogTests
                                Assert.True(WaitFor(Function() texts.Count > 0, 3000))
                                d.btnClose.PerformClick()
                            End Sub)
-                       m.TimeTToolStripMenuItem.PerformClick()
-                       tm.Stop()
                        msg.Stop()
                        Assert.StartsWith("Communication with Pegasus failed.", texts.Single())
                        m.Close()
@@ -108,11 +112,10 @@ Public Class DialogTests
         SeedSettings()
         Using unit As New StandIn()
             RunSta(Sub()
-                       Dim m = StartMain(1)
-                       Assert.True(Connected(m))
+                       Dim m = StartConnected(1)
                        Dim texts As New List(Of String)
                        Dim msg = Messages(texts)
-                       Dim tm = OnDialog(Of FSensor)(
+                       Through(Of FSensor)(m.SensorSignalCheckSToolStripMenuItem,
                            Sub(d)
                                d.btnClip.PerformClick()
                                Assert.Empty(texts)
@@ -132,8 +135,6 @@ Public Class DialogTests
                                Assert.Equal(d.txtRxLog.Text, Clipboard.GetText())
                                d.btnClose.PerformClick()
                            End Sub)
-                       m.SensorSignalCheckSToolStripMenuItem.PerformClick()
-                       tm.Stop()
                        msg.Stop()
                        Assert.Equal(1, mApp.pSys.SensCheck)
                        m.Close()
@@ -146,9 +147,8 @@ Public Class DialogTests
         SeedSettings()
         Using unit As New StandIn()
             RunSta(Sub()
-                       Dim m = StartMain(0)
-                       Assert.True(Connected(m))
-                       Dim tm = OnDialog(Of FTouch)(
+                       Dim m = StartConnected(0)
+                       Through(Of FTouch)(m.TouchSensorMToolStripMenuItem,
                            Sub(d)
                                d.NudTouchThres.Value = 0
                                d.BtnTouchResd.PerformClick()
@@ -167,8 +167,6 @@ Public Class DialogTests
                                Assert.Equal(1280, unit.LastByte("30-", 6) * 256 + unit.LastByte("30-", 7))
                                d.BtnClose.PerformClick()
                            End Sub)
-                       m.TouchSensorMToolStripMenuItem.PerformClick()
-                       tm.Stop()
                        m.Close()
                    End Sub)
         End Using
@@ -179,9 +177,8 @@ Public Class DialogTests
         SeedSettings()
         Using unit As New StandIn()
             RunSta(Sub()
-                       Dim m = StartMain(1)
-                       Assert.True(Connected(m))
-                       Dim tm = OnDialog(Of FPlus)(
+                       Dim m = StartConnected(1)
+                       Through(Of FPlus)(m.PegasusPlusPToolStripMenuItem,
                            Sub(d)
                                d.CmbNumber.SelectedIndex = 1
                                d.CmbGain.SelectedIndex = 4
@@ -212,8 +209,6 @@ Public Class DialogTests
                                Assert.True(WaitFor(Function() d.rbTriggerPio.Checked))
                                d.BtnClose.PerformClick()
                            End Sub)
-                       m.PegasusPlusPToolStripMenuItem.PerformClick()
-                       tm.Stop()
                        Assert.True(WaitFor(Function() m.lblTrigger.Text.EndsWith("PIO")))
                        m.Close()
                    End Sub)
@@ -226,8 +221,7 @@ Public Class DialogTests
         Dim unit As New StandIn()
         Try
             RunSta(Sub()
-                       Dim m = StartMain(1)
-                       Assert.True(Connected(m))
+                       Dim m = StartConnected(1)
                        For i = 1 To 8
                            mApp.sPlus(i).Thres1Value = 1000 + i
                            mApp.sPlus(i).Gain = i Mod 6
