@@ -16,9 +16,11 @@ CSV="$SETTINGS/pegasus_settings.csv"
 INI="$SETTINGS/appsettings.ini"
 mkdir -p "$SETTINGS"
 # A missing or damaged settings file is replaced by the program with defaults that hold another
-# address, so seed one first.
-if [ "$(head -n1 "$CSV" 2>/dev/null | tr -d '\r')" != "$VERSION" ] || ! grep -q '^PegasusAddress,' "$CSV"; then
-    printf '%s\r\nPegasusAddress,127.0.0.1\r\n' "$VERSION" > "$CSV"
+# address, so seed one first. Its keys are Japanese when the program runs under ja-JP.
+KEY=PegasusAddress
+case "${LC_ALL:-$LANG}" in ja_JP*) KEY='Pegasus IPアドレス' ;; esac
+if [ "$(head -n1 "$CSV" 2>/dev/null | tr -d '\r' | sed 's/^\xEF\xBB\xBF//')" != "$VERSION" ] || ! grep -q "^$KEY," "$CSV"; then
+    printf '%s\r\n%s,127.0.0.1\r\n' "$VERSION" "$KEY" > "$CSV"
 fi
 TYPE=1
 [ "$MODE" = usb ] && TYPE=0

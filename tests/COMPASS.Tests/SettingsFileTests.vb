@@ -70,6 +70,30 @@ Public Class SettingsFileTests
     End Sub
 
     <Fact>
+    Public Sub UnderJapaneseTheSettingsFileRoundTripsWithJapaneseKeys()
+        Dim dir = SeedSettings()
+        mApp.AppInitial()
+        mApp.AppCulture = Globalization.CultureInfo.GetCultureInfo("ja-JP")
+        mApp.pSys.Gain = 4
+        mApp.pSys.HeaderString = "ヘッダ"
+        mApp.sPlus(8).Thres2Value = 123456
+        mApp.PlusNumber = 7
+        Dim f = Path.Combine(dir, "ja.csv")
+        Assert.True(mApp.AccessDefaultFile(f, True))
+        Dim lines = File.ReadAllLines(f)
+        Assert.Contains("ゲイン値,4", lines)
+        Assert.Contains("8_しきい値2設定,123456", lines)
+
+        mApp.AppInitial()
+        Assert.Equal(2, mApp.pSys.Gain)
+        Assert.True(mApp.AccessDefaultFile(f, False))
+        Assert.Equal(4, mApp.pSys.Gain)
+        Assert.Equal("ヘッダ", mApp.pSys.HeaderString)
+        Assert.Equal(123456, mApp.sPlus(8).Thres2Value)
+        Assert.Equal(7, mApp.PlusNumber)
+    End Sub
+
+    <Fact>
     Public Sub ReadingFailsOnAWrongFirstLineOrANonNumericHeaderAdd()
         Dim dir = SeedSettings()
         mApp.AppInitial()
