@@ -23,6 +23,8 @@ Public Class MeasurementTests
                              Case &H72
                                  measuring = False
                                  unit.Send(FakeUnit.Frame(&H79, 8, 0, 0, 0, 0, 0, 100, 1))
+                                 ' The receive loop takes the threshold only if it came in an earlier pass.
+                                 Thread.Sleep(100)
                                  unit.Send(FakeUnit.Frame(&H78, 0, 200, 0, 100, 0, 10, 0, 0, 0, 0, 3, 232))
                                  Return FakeUnit.Frame(&H72, 0, 200, 0, 100, 0, 10, 0, 0, 0, 0, 3, 232, 0, 0, 0, 0, 7, 208, 0, 50, 0, 0, 1, 0, 0, 0, 1, 7)
                          End Select
