@@ -3,11 +3,7 @@ Imports COMPASS
 Public Class LanguageTests
     <Fact>
     Public Sub EveryNameTheCodeAsksForHasAJapaneseText()
-        Dim root = New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        While Not File.Exists(Path.Combine(root.FullName, "src", "COMPASS.vbproj"))
-            root = root.Parent
-        End While
-        Dim names = (From f In Directory.GetFiles(Path.Combine(root.FullName, "src"), "*.vb", SearchOption.AllDirectories)
+        Dim names = (From f In Directory.GetFiles(Path.Combine(RepoRoot, "src"), "*.vb", SearchOption.AllDirectories)
                      From m In Text.RegularExpressions.Regex.Matches(File.ReadAllText(f), "GetCulcString\(\s*""[^""]*""\s*,\s*""([^""]+)""\s*\)").Cast(Of Text.RegularExpressions.Match)()
                      Select m.Groups(1).Value).Distinct().ToList()
         Assert.True(names.Count > 150, names.Count.ToString())

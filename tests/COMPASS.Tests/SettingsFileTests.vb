@@ -41,20 +41,26 @@ Public Class SettingsFileTests
         Assert.Equal(FileVersion & vbCrLf & "GainValue,5" & vbCrLf, File.ReadAllText(csv))
     End Sub
 
-    <Fact>
-    Public Sub TheSettingsFileRoundTripsValuesAndPresets()
+    <Theory>
+    <InlineData("en-US", "GainValue,4", "8_Target2Threshold,123456")>
+    <InlineData("ja-JP", "ゲイン値,4", "8_しきい値2設定,123456")>
+    Public Sub TheSettingsFileRoundTripsValuesAndPresetsUnderItsCulture(culture As String, gainLine As String, presetLine As String)
         Dim dir = SeedSettings()
         mApp.AppInitial()
+        mApp.AppCulture = Globalization.CultureInfo.GetCultureInfo(culture)
         mApp.pSys.Gain = 4
         mApp.pSys.Threshold = 33
         mApp.pSys.HeaderAdd = 1
-        mApp.pSys.HeaderString = "head"
+        mApp.pSys.HeaderString = "ヘッダ"
         mApp.pSys.NetMask = "255.255.0.0"
         mApp.sPlus(8).Thres2Value = 123456
         mApp.sPlus(3).Lpf = 6
         mApp.PlusNumber = 7
         Dim f = Path.Combine(dir, "copy.csv")
         Assert.True(mApp.AccessDefaultFile(f, True))
+        Dim lines = File.ReadAllLines(f)
+        Assert.Contains(gainLine, lines)
+        Assert.Contains(presetLine, lines)
 
         mApp.AppInitial()
         Assert.Equal(2, mApp.pSys.Gain)
@@ -62,34 +68,10 @@ Public Class SettingsFileTests
         Assert.Equal(4, mApp.pSys.Gain)
         Assert.Equal(33, mApp.pSys.Threshold)
         Assert.Equal(1, mApp.pSys.HeaderAdd)
-        Assert.Equal("head", mApp.pSys.HeaderString)
+        Assert.Equal("ヘッダ", mApp.pSys.HeaderString)
         Assert.Equal("255.255.0.0", mApp.pSys.NetMask)
         Assert.Equal(123456, mApp.sPlus(8).Thres2Value)
         Assert.Equal(6, mApp.sPlus(3).Lpf)
-        Assert.Equal(7, mApp.PlusNumber)
-    End Sub
-
-    <Fact>
-    Public Sub UnderJapaneseTheSettingsFileRoundTripsWithJapaneseKeys()
-        Dim dir = SeedSettings()
-        mApp.AppInitial()
-        mApp.AppCulture = Globalization.CultureInfo.GetCultureInfo("ja-JP")
-        mApp.pSys.Gain = 4
-        mApp.pSys.HeaderString = "ヘッダ"
-        mApp.sPlus(8).Thres2Value = 123456
-        mApp.PlusNumber = 7
-        Dim f = Path.Combine(dir, "ja.csv")
-        Assert.True(mApp.AccessDefaultFile(f, True))
-        Dim lines = File.ReadAllLines(f)
-        Assert.Contains("ゲイン値,4", lines)
-        Assert.Contains("8_しきい値2設定,123456", lines)
-
-        mApp.AppInitial()
-        Assert.Equal(2, mApp.pSys.Gain)
-        Assert.True(mApp.AccessDefaultFile(f, False))
-        Assert.Equal(4, mApp.pSys.Gain)
-        Assert.Equal("ヘッダ", mApp.pSys.HeaderString)
-        Assert.Equal(123456, mApp.sPlus(8).Thres2Value)
         Assert.Equal(7, mApp.PlusNumber)
     End Sub
 

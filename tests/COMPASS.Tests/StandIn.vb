@@ -8,8 +8,7 @@ Friend Class StandIn
     Private ReadOnly mProc As Process
 
     Public Sub New(ParamArray args As String())
-        Dim root = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
-        Dim exe = Path.Combine(root, "stubs", "UnitStandIn", "bin", "Debug", "net48", "UnitStandIn.exe")
+        Dim exe = Path.Combine(RepoRoot, "stubs", "UnitStandIn", "bin", "Debug", "net48", "UnitStandIn.exe")
         mProc = Process.Start(New ProcessStartInfo("mono", $"""{exe}"" --port 10442 --pc-port 10443 {String.Join(" ", args)}") With {
             .UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardInput = True})
         AddHandler mProc.OutputDataReceived, Sub(s, e)

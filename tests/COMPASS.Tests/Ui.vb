@@ -6,6 +6,8 @@ Imports System.Threading
 
 Friend Module Ui
     Public Const FileVersion As String = "AE SYSTEM SUPPORT TOOL(PEGASUS) PARAMETER FILE 2025.06.04"
+    ''' <summary>The repository's root, five levels above tests/COMPASS.Tests/bin/Debug/net48.</summary>
+    Public ReadOnly RepoRoot As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", ".."))
 
     ''' <summary>Runs body on a new STA thread and rethrows what it throws.</summary>
     ''' <summary>What an OnDialog action threw; RunSta rethrows it.</summary>
