@@ -2,12 +2,15 @@ Imports COMPASS
 
 Public Class DecoderTests
     Private ReadOnly mConn As New MemoryConn()
+    ' The graph bitmaps live as long as the tests: under Mono a Graphics does not keep its image
+    ' alive, and drawing into a collected bitmap corrupts the heap.
+    Private Shared ReadOnly GraphHi As New Bitmap(200, 100), GraphLo As New Bitmap(200, 100)
 
     Public Sub New()
         SeedSettings()
         mApp.AppInitial()
-        mApp.gAreaHi = Graphics.FromImage(New Bitmap(200, 100))
-        mApp.gAreaLo = Graphics.FromImage(New Bitmap(200, 100))
+        mApp.gAreaHi = Graphics.FromImage(GraphHi)
+        mApp.gAreaLo = Graphics.FromImage(GraphLo)
         mDisplay.xmax = 200
         mDisplay.ymax = 100
         mApp.mConn = mConn
