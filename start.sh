@@ -46,6 +46,8 @@ fi
 STANDIN=$!
 
 cd "$ROOT/src/bin/Debug/net48"
+# The Windows UI fonts that the forms are laid out for (stubs/fonts.conf).
+export FONTCONFIG_FILE="$ROOT/stubs/fonts.conf"
 if [ "$MODE" = usb ]; then
     # The pty has no modem lines; the ptyserial stand-in lets Mono's SerialPort open it.
     export LD_PRELOAD="$ROOT/stubs/ptyserial/bin/libptyserial.so"
