@@ -18,10 +18,15 @@ mkdir -p "$SETTINGS"
 # A missing or damaged settings file is replaced by the program with defaults that hold another
 # address, so seed one first. Its keys are Japanese when the program runs under ja-JP.
 KEY=PegasusAddress
-case "${LC_ALL:-$LANG}" in ja_JP*) KEY='Pegasus IPアドレス' ;; esac
+MKEY=MelsecAddress
+PKEY=MelsecPort
+case "${LC_ALL:-$LANG}" in ja_JP*) KEY='Pegasus IPアドレス'; MKEY='マスタ/PC IPアドレス'; PKEY='マスタ/PC ポート番号' ;; esac
 if [ "$(head -n1 "$CSV" 2>/dev/null | tr -d '\r' | sed 's/^\xEF\xBB\xBF//')" != "$VERSION" ] || ! grep -q "^$KEY," "$CSV"; then
     printf '%s\r\n%s,127.0.0.1\r\n' "$VERSION" "$KEY" > "$CSV"
 fi
+# The PC (master) address and port that an upload writes to the unit, which then answers there.
+sed -i "\#^$MKEY,#d;\#^$PKEY,#d" "$CSV"
+printf '%s,127.0.0.1\r\n%s,10343\r\n' "$MKEY" "$PKEY" >> "$CSV"
 TYPE=1
 [ "$MODE" = usb ] && TYPE=0
 OTHER=$(grep -v -E '^(\[conn\]|(type|com|addr|port|myport)=)' "$INI" 2>/dev/null || true)

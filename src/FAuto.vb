@@ -101,6 +101,11 @@ Public Class FAuto
         Me.Close()
     End Sub
 
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub FAuto_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        tAutoTimer.Dispose()
+    End Sub
+
 
     Private Sub BtnSensorTx_Click(sender As Object, e As EventArgs) Handles BtnAutoTx.Click
         Dim sDat(22) As Byte

@@ -247,6 +247,11 @@ Public Class FCommunication
         Me.Close()
     End Sub
 
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub Communication_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        tNowTimer.Dispose()
+    End Sub
+
     Private Sub CmbCOM_SelectedIndexChanged(sender As Object, e As EventArgs) Handles CmbCom.SelectedIndexChanged
         ' The selected item is stored in the settings, and the USB link's port name is updated to
         ' match.

@@ -381,8 +381,8 @@ Public Class FDownload
             mApp.sPlus(i).Hpf = buff(8) >> 4 And &HF
             mApp.sPlus(i).Gain = buff(8) And &HF
             ' The device holds the threshold as 0–127 and the screen as 0–99: 127 gives 99, and 64
-            ' gives CInt(49.9) = 50.
-            mApp.sPlus(i).Threshold = CInt(buff(9) * 99 / 127)
+            ' gives CInt(49.9) = 50. Bit 7, which the Plus dialog's write sets, is not part of it.
+            mApp.sPlus(i).Threshold = CInt((buff(9) And &H7F) * 99 / 127)
             ' Only a byte of exactly 1 selects ZERO; every other value, including 0, selects
             ' THRES.
             mApp.sPlus(i).Cross = IIf(buff(10) <> 1, _
@@ -463,6 +463,32 @@ Public Class FDownload
                 Return False
             End If
             mApp.mConn.GetResponse(mApp.pSys.EC_COMM1, buff)
+        End While
+
+        ' The second block, the PC (master) address and port, as LoadCommunication reads it.
+        Array.Clear(cmd, 0, cmd.Length)
+        cmd(0) = mApp.pSys.EC_COMM2
+        arr = mApp.pSys.MelsecAddr.Split(".")
+        If Not arr.Length = 4 Then
+            Return False
+        End If
+        cmd(3) = CByte(Val(arr(0)))
+        cmd(5) = CByte(Val(arr(1)))
+        cmd(7) = CByte(Val(arr(2)))
+        cmd(9) = CByte(Val(arr(3)))
+        cmd(18) = (CLng(mApp.pSys.MelsecPort) >> 8) And &HFF
+        cmd(19) = (CLng(mApp.pSys.MelsecPort) >> 0) And &HFF
+
+        mFpga.SendCommand(cmd)
+
+        sw.Restart()
+        buff = Nothing
+        While buff Is Nothing
+            If sw.ElapsedMilliseconds > 500 Then
+                '受信エラー
+                Return False
+            End If
+            mApp.mConn.GetResponse(mApp.pSys.EC_COMM2, buff)
         End While
 
         Return True

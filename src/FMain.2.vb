@@ -418,14 +418,17 @@ Partial Public Class FMain
         SetLanguage()
 
         ' Defaults to 0 before FSelect runs. The dialog may change it, and a negative value after
-        ' it closes triggers Close().
+        ' it closes closes the form and ends the load there.
         mApp.TypeEO = 0
         'Select TypeEO
         Dim selectdlg = New FSelect
         selectdlg.ShowDialog()
         selectdlg.Dispose()
 
-        If mApp.TypeEO < 0 Then Close()
+        If mApp.TypeEO < 0 Then
+            Close()
+            Exit Sub
+        End If
 
         ' Type 0 hides the Pegasus Plus menu and the setting number; any other type hides the
         ' touch sensor menu. The axis selector is hidden in both.
@@ -503,9 +506,8 @@ Partial Public Class FMain
         ' ES_CONTINUOUS Or ES_SYSTEM_REQUIRED
         SetThreadExecutionState(&H80000001)
 
-        ' With no = 1, ItemLoad_meas fills the measurement controls from preset sPlus(1), not from
-        ' pSys. ItemLoad then sets the setting number back to Custom.
-        ItemLoad(1)
+        ' The controls show the loaded settings in pSys, with the setting number at Custom.
+        ItemLoad(0)
         mDisplay.DrawScaleLine()
 
         Timer1.Interval = REFRESH_INTERVAL
@@ -548,7 +550,7 @@ Partial Public Class FMain
         mApp.mConnUsb?.Disconnect()
         '--------------------------------
         ' Initialize timer resolution
-        timeBeginPeriod(0)
+        timeEndPeriod(1)
     End Sub
 
     Private Sub ToolReadSetting_Click(sender As Object, e As EventArgs) Handles ToolReadSetting.Click

@@ -210,11 +210,13 @@ Partial Public Class FMain
             End If
 
             '測定画面保持の為
+            mApp.gAreaHi.Dispose()
             PicGraphHi.Image.Dispose()
             PicGraphHi.Image = New Bitmap(PicGraphHi.Width, PicGraphHi.Height)
             'Graphicsオブジェクトの作成 
             mApp.gAreaHi = Graphics.FromImage(PicGraphHi.Image)
 
+            mApp.gAreaLo.Dispose()
             PicGraphLo.Image.Dispose()
             PicGraphLo.Image = New Bitmap(PicGraphLo.Width, PicGraphLo.Height)
             'Graphicsオブジェクトの作成 
@@ -343,7 +345,8 @@ Partial Public Class FMain
                 cmbMainHpf.SelectedIndex = (rsp(8) >> 4 And 15)   ' Uint4    P1B attack 0 - 15
                 cmbMainGain.SelectedIndex = (rsp(8) >> 0 And 15)  'UInt4  P1A attack 0 - 15
                 '------------------------------------------
-                nudMainThreshold.Value = rsp(9) * 99 / 127
+                ' The echo carries bit 7 as the start frame sent it; the threshold is the low 7 bits.
+                nudMainThreshold.Value = (rsp(9) And &H7F) * 99 / 127
                 cmbMainAxis.SelectedIndex = (rsp(10) >> 4 And 15)  'UINIT4   B0=None 1=X 2=Y 4=Z
                 ' Only a low nibble of exactly 1 maps to ZERO. Every other mode value maps to
                 ' THRES.
@@ -361,21 +364,20 @@ Partial Public Class FMain
             cmbMainHpf.SelectedIndex = (rsp2(8) >> 4) And &HF
             cmbMainLpf.SelectedIndex = rsp2(7) And &HF
             cmbMainCounts.SelectedIndex = IIf((rsp2(10) >> 0 And 15) = 1, mApp.CROSS_MODE.ZERO, mApp.CROSS_MODE.THRES) '(CrossMode + *mMODE)          3:Touch Zero.Threshold 1:Zero
-            nudMainThreshold.Value = rsp2(9) * 99 / 127
+            nudMainThreshold.Value = (rsp2(9) And &H7F) * 99 / 127
             nudMainApportion.Value = rsp2(6)  ' Uint8
             cmbMainInterval.SelectedIndex = rsp2(5)  ' Uint8                     0=Continuous, Other= (this->P10[x][pn].value1 * 256) +  this->P10[x][pn].value2  
 
 
-            ' Byte 4 zero selects index 1; non-zero selects index 0.
-            cmbLoggingMode.SelectedIndex = IIf(rsp2(4) = 0, 1, 0)
+            ' Byte 4 zero is continuous logging; non-zero is the timer, as the start frame sends it.
+            cmbLoggingMode.SelectedIndex = IIf(rsp2(4) = 0, mApp.LOGGING_MODE.CONT, mApp.LOGGING_MODE.TIMER)
+            ' The axis is the high nibble of byte 10, as in the start echo.
+            cmbMainAxis.SelectedIndex = (rsp2(10) >> 4 And 15)
 
-            ' Non-zero logging selects axis index 1 and shows byte 4. Zero selects axis index 0
-            ' and shows 100.
+            ' Non-zero logging shows byte 4. Zero shows 100.
             If (rsp2(4) <> 0) Then
-                cmbMainAxis.SelectedIndex = 1
                 NudMainLogging.Value = rsp2(4)
             Else
-                cmbMainAxis.SelectedIndex = 0
                 NudMainLogging.Value = 100
             End If
         End If
@@ -460,6 +462,7 @@ Partial Public Class FMain
             fm.Refresh()
         Else
             fm.ShowDialog()
+            fm.Dispose()
             messflag = False
         End If
         System.Windows.Forms.Application.DoEvents()
@@ -870,6 +873,7 @@ Partial Public Class FMain
 
         ResizeGraph()
 
+        mApp.gAreaHi?.Dispose()
         If Not IsNothing(PicGraphHi.Image) Then
             PicGraphHi.Image.Dispose()
         End If
@@ -880,6 +884,7 @@ Partial Public Class FMain
         'Graphicsオブジェクトの作成 
         mApp.gAreaHi = Graphics.FromImage(PicGraphHi.Image)
 
+        mApp.gAreaLo?.Dispose()
         If Not IsNothing(PicGraphLo.Image) Then
             PicGraphLo.Image.Dispose()
         End If

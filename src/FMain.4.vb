@@ -114,6 +114,7 @@ Partial Public Class FMain
             lblErrorInformation.BackColor = Color.Red
             lblErrorInformation.Text = mApp.GetCulcString("Abnormal filter setting", "jpn_エラー情報_フィルタ設定異常")
         Else
+            lblErrorInformation.ForeColor = SystemColors.ControlText
             lblErrorInformation.BackColor = Color.White
             lblErrorInformation.Text = "---"
         End If
@@ -213,12 +214,19 @@ Partial Public Class FMain
         ' The new bitmap is assigned before the old one is disposed, so the PictureBox never holds
         ' a disposed image.
         PicGraphHi.Image = New Bitmap(PicGraphHi.Width, PicGraphHi.Height)
-        mApp.gAreaHi = Graphics.FromImage(PicGraphHi.Image)
+        ' The old Graphics is released under the lock the receive side draws with.
+        SyncLock mApp.GraphLock
+            mApp.gAreaHi?.Dispose()
+            mApp.gAreaHi = Graphics.FromImage(PicGraphHi.Image)
+        End SyncLock
         If del IsNot Nothing Then del.Dispose()
 
         del = CType(PicGraphLo.Image, Bitmap)
         PicGraphLo.Image = New Bitmap(PicGraphLo.Width, PicGraphLo.Height)
-        mApp.gAreaLo = Graphics.FromImage(PicGraphLo.Image)
+        SyncLock mApp.GraphLock
+            mApp.gAreaLo?.Dispose()
+            mApp.gAreaLo = Graphics.FromImage(PicGraphLo.Image)
+        End SyncLock
         If del IsNot Nothing Then del.Dispose()
 
         ' Scale lines are drawn only after both gAreaHi and gAreaLo point at the new bitmaps.

@@ -47,7 +47,7 @@ Partial Public Class FMain
     ''' clears them or the thread ends. Setting them without a later clearing call keeps sleep or
     ''' display-off suppressed for that whole time.
     ''' </summary>
-    Private Declare Auto Function SetThreadExecutionState Lib "kernel32.dll" (ByVal esFlags As Long) As Long
+    Private Declare Auto Function SetThreadExecutionState Lib "kernel32.dll" (ByVal esFlags As Integer) As Integer
 
 #End Region
 

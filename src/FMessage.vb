@@ -18,9 +18,9 @@ Public Class FMessage
         End If
 
         Label1.Text = Mess
-        ' Only ever widens: label Left 20 and Width 480 against form Width 460 gives 500 > 490, so
+        ' Only ever widens: label Left 20 and Width 480 against form Width 460 gives 500 > 430, so
         ' Width becomes 530.
-        If (Label1.Left + Label1.Width) > (Me.Width + 30) Then
+        If (Label1.Left + Label1.Width) > (Me.Width - 30) Then
             Me.Width = (Label1.Left + Label1.Width) + 30
         End If
 

@@ -312,9 +312,9 @@ Public Class FPlus
         Dim iconSize As Size = SystemInformation.SmallIconSize
         Dim iconImage As New Bitmap(iconSize.Width, iconSize.Height)
 
-        Using graph As Graphics = Graphics.FromImage(iconImage)
+        Using graph As Graphics = Graphics.FromImage(iconImage), question As Bitmap = SystemIcons.Question.ToBitmap()
             graph.InterpolationMode = InterpolationMode.HighQualityBicubic
-            graph.DrawImage(SystemIcons.Question.ToBitmap(),
+            graph.DrawImage(question,
               New Rectangle(Point.Empty, iconSize))
         End Using
 
@@ -340,6 +340,10 @@ Public Class FPlus
     Private Sub BtnCANCEL_Click(sender As Object, e As EventArgs) Handles BtnClose.Click
         MonTimer.Enabled = False
         Me.Close()
+    End Sub
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub FPlus_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        MonTimer.Dispose()
     End Sub
     Private Sub btnRead12_Click(sender As Object, e As EventArgs) Handles btnRead12.Click
         ' Each frame is 23 bytes. Byte 0 is the command code, and OR-ing in &H80 marks a read
@@ -565,7 +569,6 @@ Public Class FPlus
                     mApp.sPlus(temp).Logging = Math.Min(Math.Max(CInt(response(4)), 10), 200)
                 Else
                     mApp.sPlus(temp).LoggingMode = 0
-                    mApp.sPlus(temp).Logging = Threshold
                 End If
 
                 mApp.sPlus(temp).TxInterval = response(5)
@@ -579,9 +582,10 @@ Public Class FPlus
                 Gain = Math.Min(Math.Max(Gain, 0), 5)
                 mApp.sPlus(temp).Gain = Gain
 
-                ' Maps the raw byte back with 99/127. For example, 64*99/127 = 49.9, which becomes
-                ' 50. The result is clamped to the 0..99 range of NudThreshold.
-                Gain = response(9) * 99 / 127
+                ' Maps the raw byte back with 99/127 after dropping bit 7, which the write sets. For
+                ' example, &HC0 gives 64*99/127 = 49.9, which becomes 50. The result is clamped to
+                ' the 0..99 range of NudThreshold.
+                Gain = (response(9) And &H7F) * 99 / 127
                 Gain = Math.Min(Math.Max(Gain, 0), 99)
                 mApp.sPlus(temp).Threshold = Gain
 
@@ -640,7 +644,7 @@ Public Class FPlus
     End Sub
     Private Sub TxtValue1_Leave(sender As Object, e As EventArgs) Handles TxtValue1.Leave
         If iniFlag Then Exit Sub
-        Dim value As ULong
+        Dim value As Long
         value = Val(DirectCast(sender, TextBox).Text)
 
         ' The cap of 99999999 matches the eight-character MaxLength of the text box. The text is
@@ -661,7 +665,7 @@ Public Class FPlus
     End Sub
     Private Sub TxtValue2_Leave(sender As Object, e As EventArgs) Handles TxtValue2.Leave
         If iniFlag Then Exit Sub
-        Dim value As ULong
+        Dim value As Long
         value = Val(DirectCast(sender, TextBox).Text)
 
         If 99999999 < value Then value = 99999999

@@ -101,6 +101,11 @@ Public Class FSensor
         Me.Close()
     End Sub
 
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub FSensor_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        tNowTimer.Dispose()
+    End Sub
+
 
 #Region "センサ信号チェック"
 

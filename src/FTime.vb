@@ -128,6 +128,11 @@ Public Class FTime
         Me.Close()
     End Sub
 
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub FTime_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        MonTimer.Dispose()
+    End Sub
+
     Private Sub BtnTimeRx_Click(sender As System.Object, e As System.EventArgs) Handles btnTimeRx.Click
 
         ' Index 22 as the upper bound gives a 23-byte message, bytes 0 to 22.

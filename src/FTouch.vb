@@ -57,6 +57,11 @@ Public Class FTouch
         Me.Close()
     End Sub
 
+    ' However the dialog is closed, its timer ends with it.
+    Private Sub FTouch_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        MonTimer.Dispose()
+    End Sub
+
     Private Sub BtnTouchResd_Click(sender As Object, e As EventArgs) Handles BtnTouchResd.Click  '[読出し]ボタンのクリック中
         Dim iniData As Byte() = New Byte(22) {}
         ' Setting bit 7 of the command byte makes this a read request. Write sends EC_TOUCH
@@ -105,6 +110,9 @@ Public Class FTouch
         Dim vData As Double
         Dim rData As Byte() = Nothing
         If mApp.mConn.GetResponse(mApp.pSys.EC_TOUCH, rData) Then
+            ' As in Load, iniFlag keeps the ValueChanged handlers from turning the rounded display
+            ' values back into pSys over the raw values read here.
+            iniFlag = True
             ' The reply uses the same byte layout as the write: bytes 2..9, high byte first.
             mApp.pSys.TouchCount = rData(2) * 256 + rData(3)
             NudTouchCount.Value = CType(mApp.pSys.TouchCount, Decimal)
@@ -120,6 +128,7 @@ Public Class FTouch
             NudTouchEngThres.Value = CType(Math.Round(vData, 1), Decimal)
             mApp.pSys.TouchOut = rData(8) * 256 + rData(9)
             NudTouchOut.Value = CType(mApp.pSys.TouchOut, Decimal)
+            iniFlag = False
             ' Reset leaves IsRunning False, so a request that was answered never raises the
             ' timeout.
             swResponse.Reset()

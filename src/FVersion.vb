@@ -31,7 +31,7 @@ Public Class FVersion
         Me.Close()
     End Sub
 
-    Private Sub LblVer_MouseDown(sender As Object, e As MouseEventArgs) Handles lblVer.MouseDown
+    Private Sub LblVer_MouseDown(sender As Object, e As MouseEventArgs) Handles lblVer.MouseDown, lblCopyRight.MouseDown
         Me.Close()
     End Sub
 

@@ -72,7 +72,7 @@ Module LogData
         dataList.Add(New SummaryData("Energy-Maximum", BytesToLong(smr, 8, 6)))
         dataList.Add(New SummaryData("Energy-Total", BytesToLong(smr, 14, 6)))
         dataList.Add(New SummaryData("RMS-Maximum", BytesToLong(smr, 20, 2)))
-        dataList.Add(New SummaryData("RMS-Total", BytesToLong(smr, 22, 2)))
+        dataList.Add(New SummaryData("RMS-Total", BytesToLong(smr, 22, 4)))
 
         If (thres IsNot Nothing) Then
             'Th初期化
@@ -172,7 +172,7 @@ Module LogData
         Public Sub New(_title As String, _value As Long)
             Title = _title
             Value = _value
-            ThFlag = 0
+            ThFlag = -1
             ThValue = 0
             ThResult = 0
         End Sub

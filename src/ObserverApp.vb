@@ -97,6 +97,8 @@ Public Class ConnUsb
 
     Public PortName As String
     Protected mPort As SerialPort
+    ' Bytes read but not yet a whole frame; they wait here for the rest.
+    Private dataAll As New List(Of Byte)
 
     Public Overrides ReadOnly Property IsOpen As Boolean
         Get
@@ -134,6 +136,7 @@ Public Class ConnUsb
     End Function
 
     Protected Overrides Sub Close()
+        dataAll.Clear()
         If mPort IsNot Nothing Then
             Try
                 mPort.Dispose()
@@ -158,8 +161,6 @@ Public Class ConnUsb
     Protected Overrides Function Recv() As Byte()
         If Not IsOpen Then Return Nothing
 
-        Dim dataAll As New List(Of Byte)
-
         Try
             Do
                 ' Reads only what is missing to make 33 bytes. After a checksum failure the first
@@ -167,7 +168,7 @@ Public Class ConnUsb
                 ' byte at a time to regain packet alignment.
                 Dim len As Integer = 33 - dataAll.Count
                 ' Nothing is read until the missing bytes are buffered, so Read does not wait on
-                ' its timeout.
+                ' its timeout; the bytes already read wait for the next call.
                 If mPort.BytesToRead < len Then
                     Exit Do
                 End If
@@ -183,6 +184,7 @@ Public Class ConnUsb
                     Continue Do
                 End If
 
+                dataAll.Clear()
                 Return data
             Loop
         Catch ex As Exception

@@ -396,10 +396,9 @@ Module mApp
                         If smbuf = "" Then
                             Exit Do                         '//データ終了
                         End If
-                        ' Only the first two fields are used, so a value that contains a comma,
-                        ' such as a folder path or header string, is cut at its first comma when
-                        ' read back.
-                        csvArray = smbuf.Split(",")
+                        ' Split at the first comma only, so a value that contains a comma, such
+                        ' as a folder path or header string, is read back whole.
+                        csvArray = smbuf.Split({","c}, 2)
                         ' A line with no comma stops all further reading, not just this line.
                         If UBound(csvArray) < 1 Then
                             Exit Do

@@ -200,7 +200,7 @@ Module mDisplay
                     ener_maxChange_sec = ener_maxChange_sec * 256 + stored(14)
                     ener_maxChange_sec = ener_maxChange_sec * 256 + stored(15)
                     ener_maxChange_sec = ener_maxChange_sec * 256 + stored(16)
-                    ener_maxChange_count = stored(9)
+                    ener_maxChange_count = stored(17)
                 End If
                 '要約ファイル処理
                 fn = SaveFolName & SaveFileTitle & "summary.csv"

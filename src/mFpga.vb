@@ -88,7 +88,6 @@ Module mFpga
         rPower = rsp(ptr) >> 2 And 3
         rLogging = rsp(ptr) >> 4 And 1
         ptr += 1
-        rPower = rsp(ptr)
         ptr += 1
         Dim i As Integer
         rGain = rsp(ptr) And &HF
@@ -188,9 +187,6 @@ Module mFpga
             requestPlus2()
         End If
         mApp.DataReadFlag = True             'set new data read flag
-        ' While fFileDate still equals LANSTARTTIME it counts as unset, and the first data
-        ' replaces it with the current time.
-        If mApp.LANSTARTTIME = fFileDate Then fFileDate = Now
         ' dispcount toggles between 0 and 1, so the graph is refreshed on every other 1 ms packet.
         If dispcount = 0 Then
             mApp.fDataActive = True             'data active for log

@@ -5,7 +5,7 @@ Namespace AppSettings
         ''' Scale factors for range steps 0 to 15. Init multiplies the energy and count maxima by
         ''' these, so the array needs at least 16 entries.
         ''' </summary>
-        Private GRAPH_COEF() As Double = {1, 10, 20, 50, 100, 500, 1000, 2000, 5000, 10000, 20000, 50000, 100000, 200000, 500000, 10000}
+        Private GRAPH_COEF() As Double = {1, 10, 20, 50, 100, 500, 1000, 2000, 5000, 10000, 20000, 50000, 100000, 200000, 500000, 1000000}
 
         ''' <summary>
         ''' Fills pSys with defaults and does nothing when pSys has not been created. Load also

@@ -212,12 +212,8 @@ Public Class Unit
                     Return
                 End If
                 Dim blk() As Byte = If(code = EC_PLUS1, mPlus1(p), mPlus2(p))
-                If Not isRead Then
-                    StoreBlock(blk, f)
-                    ' Bit 7 of the threshold byte only marks the value as set (FPlus and the start
-                    ' frame send it); the unit keeps the 0-127 threshold.
-                    If code = EC_PLUS2 Then blk(9) = CByte(blk(9) And &H7F)
-                End If
+                ' Kept as written: the threshold byte keeps bit 7 when the PC set it (FPlus does).
+                If Not isRead Then StoreBlock(blk, f)
                 Send(Copy(blk))
 
             Case EC_SENSOR
@@ -250,7 +246,8 @@ Public Class Unit
                 r(6) = mApportion
                 r(7) = mLpf
                 r(8) = mHpfGain
-                r(9) = mThreshold
+                ' The echo marks the threshold with bit 7, as the start frame does.
+                r(9) = CByte(mThreshold Or &H80)
                 r(10) = mAxisMode
                 Send(r)
 
@@ -387,8 +384,8 @@ Public Class Unit
         Dim wire As Integer = (Errors >> 2) And 3       ' cable disconnected / short
         b(ofs) = CByte((mInterval And &HF) Or ((mApportion And &HF) << 4))
         b(ofs + 1) = CByte(wire Or (power << 2) Or (If(mLogging, 1, 0) << 4))
-        ' Not read by GetDataStore; Get1msDataStore reads it as the power status, so it holds that.
-        b(ofs + 2) = CByte(power)
+        ' Not read by either decoder.
+        b(ofs + 2) = 0
         b(ofs + 3) = mHpfGain                           ' HPF high nibble, gain low nibble
         b(ofs + 4) = mThreshold
         b(ofs + 5) = CByte((mAxisMode And &HF) Or ((mLpf And &HF) << 4))

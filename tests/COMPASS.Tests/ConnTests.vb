@@ -39,6 +39,16 @@ Friend Class MemoryConn
     End Sub
 End Class
 
+''' <summary>The LAN link with its receiving socket in view.</summary>
+Friend Class ProbeLan
+    Inherits ConnLan
+    Public ReadOnly Property RecvClient As Net.Sockets.UdpClient
+        Get
+            Return mRecvClient
+        End Get
+    End Property
+End Class
+
 Public Class ConnTests
     Public Sub New()
         mApp.pSys = New ClsVar()
@@ -63,7 +73,7 @@ Public Class ConnTests
 
     <Fact>
     Public Sub LanConnectsAsksTheVersionAndReconnectsAfterTheUnitWasGone()
-        Dim c As New ConnLan With {.Type = ConnType.LAN, .IpAddr = "127.0.0.1", .SendPort = 10452, .RecvPort = 10453}
+        Dim c As New ProbeLan With {.Type = ConnType.LAN, .IpAddr = "127.0.0.1", .SendPort = 10452, .RecvPort = 10453}
         Dim rsp As Byte() = Nothing
         Using unit As New FakeUnit(10452, 10453)
             unit.Reply = Function(f) If(f(0) = &H7, AskReply(3, "ABC"), Nothing)
@@ -72,6 +82,10 @@ Public Class ConnTests
             Assert.Equal(3, rsp(13))
             Assert.Equal(AscW("A"c), rsp(16))
             Assert.True(c.IsOpen)
+            ' A send with the ports unchanged keeps the receiving socket and what waits in it.
+            Dim recv = c.RecvClient
+            c.RequestState()
+            Assert.Same(recv, c.RecvClient)
         End Using
         ' With the unit gone the sends fail and the loop opens the link again and again.
         For i = 1 To 4
@@ -123,6 +137,17 @@ Public Class ConnTests
                     Assert.True(Until(Function() c.GetResponse(&H7, rsp)))
                     Assert.Equal(reply, rsp)
                     Assert.False(c.GetResponse(&H60, rsp))
+
+                    ' A frame cut after a bad byte is completed by the byte that comes later.
+                    Dim touch = FakeUnit.Frame(&H30, 1, 2)
+                    Dim head = {CByte(&H11)}.Concat(touch.Take(32)).ToArray()
+                    toPc.Write(head, 0, head.Length)
+                    toPc.Flush()
+                    Thread.Sleep(300)
+                    toPc.Write(touch, 32, 1)
+                    toPc.Flush()
+                    Assert.True(Until(Function() c.GetResponse(&H30, rsp)))
+                    Assert.Equal(touch, rsp)
                     c.Disconnect()
                     Assert.False(c.IsOpen)
                 End Using

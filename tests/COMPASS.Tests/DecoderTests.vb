@@ -65,6 +65,13 @@ Public Class DecoderTests
         Assert.StartsWith("12:34:56.100,100,1,50,3,1,", rows(1))
         Assert.StartsWith("12:34:56.101,4000,2,50,3,1,", rows(2))
         mApp.DataSaveFlag = False
+
+        ' The power status is bits 2-3 of byte 169; byte 170 is not part of it.
+        Dim c = Block(0, False, 1, 2, 3, 4, 5, 6, 7, 8, 9, 10)
+        c(169) = 1 << 2
+        c(170) = 2
+        Assert.True(mFpga.Get1msDataStore(c))
+        Assert.Equal(1, mFpga.rPower)
     End Sub
 
     <Fact>

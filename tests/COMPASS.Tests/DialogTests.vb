@@ -165,6 +165,14 @@ Public Class DialogTests
                                Assert.Equal(3, unit.LastByte("30-", 3))
                                Assert.Equal(491, unit.LastByte("30-", 4) * 256 + unit.LastByte("30-", 5))
                                Assert.Equal(1280, unit.LastByte("30-", 6) * 256 + unit.LastByte("30-", 7))
+
+                               ' Raw values that the rounded display cannot hold stay as the unit gave them.
+                               mApp.pSys.TouchThres = 4
+                               mApp.pSys.TouchEngThres = 1
+                               d.BtnTouchWrite.PerformClick()
+                               Assert.True(WaitFor(Function() d.NudTouchThres.Value = 2 AndAlso d.NudTouchEngThres.Value = 0))
+                               Assert.Equal(4, mApp.pSys.TouchThres)
+                               Assert.Equal(1, mApp.pSys.TouchEngThres)
                                d.BtnClose.PerformClick()
                            End Sub)
                        m.Close()
@@ -183,6 +191,12 @@ Public Class DialogTests
                                d.CmbNumber.SelectedIndex = 1
                                d.CmbGain.SelectedIndex = 4
                                d.CmbCounts.SelectedIndex = 1
+                               d.NudThreshold.Value = 50
+                               d.NudLogging.Value = 30
+                               TypeAndLeave(d.TxtValue1, "-5")
+                               TypeAndLeave(d.TxtValue2, "-7")
+                               Assert.Equal("0", d.TxtValue1.Text)
+                               Assert.Equal(0, mApp.sPlus(2).Thres2Value)
                                Assert.Equal(4, mApp.sPlus(2).Gain)
                                Assert.Equal(2, mApp.sPlus(1).Gain)
                                d.btnWrite12.PerformClick()
@@ -190,15 +204,21 @@ Public Class DialogTests
                                Assert.Equal(2, unit.LastByte("62-", 3))
                                Assert.Equal(2, unit.LastByte("64-", 3))
                                Assert.Equal(&H14, unit.LastByte("64-", 8))
+                               Assert.Equal(&HC0, unit.LastByte("64-", 9))
                                Assert.Equal(3, unit.LastByte("64-", 10))
 
                                d.CmbGain.SelectedIndex = 0
                                d.CmbCounts.SelectedIndex = 0
+                               d.NudThreshold.Value = 0
                                Assert.Equal(0, mApp.sPlus(2).Gain)
                                d.btnRead12.PerformClick()
                                Assert.True(WaitFor(Function() d.CmbGain.SelectedIndex = 4))
                                Assert.Equal(4, mApp.sPlus(2).Gain)
                                Assert.Equal(1, mApp.sPlus(2).Cross)
+                               ' Bit 7 of the threshold byte is not part of the value.
+                               Assert.Equal(50, mApp.sPlus(2).Threshold)
+                               ' Continuous logging keeps the timer value for a later switch.
+                               Assert.Equal(30, mApp.sPlus(2).Logging)
 
                                d.rbTriggerPio.Checked = True
                                d.btnWrite3.PerformClick()
@@ -216,8 +236,44 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub UploadThenDownloadKeepsEveryPresetInItsPlace()
+    Public Sub ADialogClosedByItsCloseBoxTakesNoMoreAnswers()
         SeedSettings()
+        Using unit As New StandIn()
+            RunSta(Sub()
+                       Dim texts As New List(Of String)
+                       ' What a closed dialog polled for is left for whoever asks next.
+                       Dim untaken = Sub(code As Byte)
+                                         mApp.mConn.SetResponse(code, FakeUnit.Frame(code))
+                                         WaitFor(Function() False, 700)
+                                         Dim rsp As Byte() = Nothing
+                                         Assert.True(mApp.mConn.GetResponse(code, rsp), code.ToString("X2"))
+                                     End Sub
+                       For Each type In {0, 1}
+                           Dim m = StartConnected(type)
+                           Dim msg = Messages(texts)
+                           If type = 0 Then
+                               Through(Of FCommunication)(m.CommunicationCToolStripMenuItem, Sub(d) d.Close())
+                               untaken(&H50)
+                               Through(Of FTime)(m.TimeTToolStripMenuItem, Sub(d) d.Close())
+                               untaken(&H60)
+                               Through(Of FSensor)(m.SensorSignalCheckSToolStripMenuItem, Sub(d) d.Close())
+                               untaken(&H20)
+                               Through(Of FTouch)(m.TouchSensorMToolStripMenuItem, Sub(d) d.Close())
+                               untaken(&H30)
+                           Else
+                               Through(Of FPlus)(m.PegasusPlusPToolStripMenuItem, Sub(d) d.Close())
+                               untaken(&H66)
+                           End If
+                           msg.Stop()
+                           m.Close()
+                       Next
+                   End Sub)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UploadThenDownloadKeepsEveryPresetInItsPlace()
+        SeedSettings("MelsecAddress,127.0.0.1" & vbCrLf & "MelsecPort,10443" & vbCrLf)
         Dim unit As New StandIn()
         Try
             RunSta(Sub()
@@ -239,6 +295,8 @@ Public Class DialogTests
                                                        End Sub)
                        m.UploadToolStripMenuItem.PerformClick()
                        Assert.Equal({"Upload completed"}, texts)
+                       Assert.Equal({127, 0, 0, 1}, {3, 5, 7, 9}.Select(Function(i) unit.LastByte("52-", i)))
+                       Assert.Equal(10443, unit.LastByte("52-", 18) * 256 + unit.LastByte("52-", 19))
                        Assert.Equal(1008, unit.Received("62-").Where(Function(f) f.Split("-"c)(3) = "08").Select(Function(f) Convert.ToInt32(String.Join("", f.Split("-"c).Skip(7).Take(4)), 16)).Single())
 
                        For i = 1 To 8

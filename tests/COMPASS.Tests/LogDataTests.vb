@@ -47,6 +47,7 @@ Public Class LogDataTests
         Assert.Equal("Amplitude-Maximum(mV),200,0,0,0", rows(0))
         Assert.Equal("Energy-Maximum,1000,1,500,1", rows(3))
         Assert.Equal("RMS-Maximum,50,2,40,0", rows(5))
+        Assert.Equal("RMS-Total,256,0,0,0", rows(6))
         Assert.Equal("Energy-Apportionment,100", rows(7))
         Assert.Equal("LPF(kHz),360", rows(10))
     End Sub

@@ -15,7 +15,6 @@ Public Class MeasurementTests
                                  Dim echo = FakeUnit.Frame(&H70)
                                  Array.Copy(f, 3, echo, 3, 8)
                                  echo(8) = &H24
-                                 echo(9) = CByte(f(9) And &H7F)
                                  Return echo
                              Case &H73
                                  logging = f(2) = 1
@@ -25,7 +24,7 @@ Public Class MeasurementTests
                                  unit.Send(FakeUnit.Frame(&H79, 8, 0, 0, 0, 0, 0, 100, 1))
                                  ' The receive loop takes the threshold only if it came in an earlier pass.
                                  Thread.Sleep(100)
-                                 unit.Send(FakeUnit.Frame(&H78, 0, 200, 0, 100, 0, 10, 0, 0, 0, 0, 3, 232))
+                                 unit.Send(FakeUnit.Frame(&H78, 0, 200, 0, 100, 0, 10, 0, 0, 10, 0, 3, 232, 0, 0, 0, 5))
                                  Return FakeUnit.Frame(&H72, 0, 200, 0, 100, 0, 10, 0, 0, 0, 0, 3, 232, 0, 0, 0, 0, 7, 208, 0, 50, 0, 0, 1, 0, 0, 0, 1, 7)
                          End Select
                          Return Nothing
@@ -129,9 +128,9 @@ Public Class MeasurementTests
         Assert.StartsWith("Time(h:mm:ss.000),Amplitude(mV)", rows(0))
         Assert.Equal("1000,100,7,10,OK,OK,20,1000,30,0,0,1", String.Join(",", rows(1).Split(","c).Skip(2)))
         Dim summary = File.ReadAllLines(Path.Combine(runDir, "0", files(2)))
-        Assert.Contains("Energy-Maximum,1000,1,100,1", summary)
+        Assert.Contains("Energy-Maximum,167773160,1,100,1", summary)
         Dim stopSummary = File.ReadAllLines(Path.Combine(runDir, "0", files(0)))
-        Assert.Contains("RMS-Maximum(mV),50,0,0,0", stopSummary)
+        Assert.Contains("RMS-Maximum(mV),50,2,16777216000,5", stopSummary)
         Assert.False(File.Exists(leftover))
     End Sub
 
@@ -140,20 +139,26 @@ Public Class MeasurementTests
         SeedSettings("3_GainValue,5" & vbCrLf & "3_LPFValue,2" & vbCrLf)
         Using unit = StreamingUnit(1, preset:=3)
             Dim streaming = unit.Reply
-            unit.Reply = Function(f) If(f(0) = &HE4, FakeUnit.Frame(&H64, 0, f(3), 0, 1, 0, 6, &H14, 0, 1), streaming(f))
+            unit.Reply = Function(f) If(f(0) = &HE4, FakeUnit.Frame(&H64, 0, f(3), 0, 1, 0, 6, &H14, &HC0, &H21), streaming(f))
             RunSta(Sub()
                        Dim m = StartMain(1)
                        Assert.True(WaitFor(Function() m.lblTrigger.Text.EndsWith("PC")))
                        m.cmbSettingNo.SelectedIndex = 3
                        Dim tm = OnDialog(Of FMessage)(Sub(f) f.Button1.PerformClick())
-                       Dim shown = False
+                       Dim shown = False, threshold = 0D, axis = 0, loggingMode = 0
                        After(300, Sub()
                                       shown = WaitFor(Function() m.cmbMainLpf.SelectedIndex = 6 AndAlso m.cmbMainGain.SelectedIndex = 4 AndAlso m.cmbMainHpf.SelectedIndex = 1)
+                                      threshold = m.nudMainThreshold.Value
+                                      axis = m.cmbMainAxis.SelectedIndex
+                                      loggingMode = m.cmbLoggingMode.SelectedIndex
                                       m.btnStart.PerformClick()
                                   End Sub)
                        m.btnStart.PerformClick()
                        tm.Stop()
                        Assert.True(shown)
+                       Assert.Equal(50D, threshold)
+                       Assert.Equal(2, axis)
+                       Assert.Equal(0, loggingMode)
                        Assert.Equal(3, m.cmbSettingNo.SelectedIndex)
                        m.Close()
                    End Sub)

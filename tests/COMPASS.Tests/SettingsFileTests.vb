@@ -3,11 +3,12 @@ Imports COMPASS
 Public Class SettingsFileTests
     <Fact>
     Public Sub StartReadsTheSettingsFilesAndClosingWritesAppSettings()
-        Dim dir = SeedSettings("1_GainValue,4" & vbCrLf & "1_HPFValue,3" & vbCrLf, "amp_max=3000" & vbLf & "screen=0" & vbLf)
+        Dim dir = SeedSettings("GainValue,4" & vbCrLf & "HPFValue,3" & vbCrLf & "1_GainValue,1" & vbCrLf, "amp_max=3000" & vbLf & "screen=0" & vbLf)
         RunSta(Sub()
                    Dim m = StartMain(0)
                    Assert.Equal(4, m.cmbMainGain.SelectedIndex)
                    Assert.Equal(3, m.cmbMainHpf.SelectedIndex)
+                   Assert.Equal(4, mApp.pSys.Gain)
                    Assert.Equal("3000", m.TxtAmpMax.Text)
                    Assert.True(m.RbScreen1.Checked)
                    m.RbScreen2.Checked = True
@@ -51,7 +52,7 @@ Public Class SettingsFileTests
         mApp.pSys.Gain = 4
         mApp.pSys.Threshold = 33
         mApp.pSys.HeaderAdd = 1
-        mApp.pSys.HeaderString = "ヘッダ"
+        mApp.pSys.HeaderString = "ヘッダ,2"
         mApp.pSys.NetMask = "255.255.0.0"
         mApp.sPlus(8).Thres2Value = 123456
         mApp.sPlus(3).Lpf = 6
@@ -68,7 +69,7 @@ Public Class SettingsFileTests
         Assert.Equal(4, mApp.pSys.Gain)
         Assert.Equal(33, mApp.pSys.Threshold)
         Assert.Equal(1, mApp.pSys.HeaderAdd)
-        Assert.Equal("ヘッダ", mApp.pSys.HeaderString)
+        Assert.Equal("ヘッダ,2", mApp.pSys.HeaderString)
         Assert.Equal("255.255.0.0", mApp.pSys.NetMask)
         Assert.Equal(123456, mApp.sPlus(8).Thres2Value)
         Assert.Equal(6, mApp.sPlus(3).Lpf)
@@ -101,6 +102,7 @@ Public Class SettingsFileTests
 
         COMPASS.AppSettings.AppSettings.Init()
         Assert.Equal("COM1", mApp.pSys.ConnectCom)
+        Assert.True(mApp.pSys.MAXENERGY(15) > mApp.pSys.MAXENERGY(14))
         Assert.True(COMPASS.AppSettings.AppSettings.Load(f))
         Assert.Equal("/dev/ttyUSB3", mApp.pSys.ConnectCom)
         Assert.Equal(42.0, mApp.pSys.MAXVALUE(5))

@@ -17,4 +17,20 @@ Public Class StartTests
                    Assert.True(m.IsDisposed)
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub ExitInTheTypeDialogClosesWithoutTalkingToTheUnit()
+        SeedSettings()
+        Using unit As New FakeUnit()
+            RunSta(Sub()
+                       Dim tm = OnDialog(Of FSelect)(Sub(f) f.btnExit.PerformClick())
+                       Dim m = COMPASS.My.MyProject.Forms.FMain
+                       m.Show()
+                       tm.Stop()
+                       Assert.True(WaitFor(Function() m.IsDisposed))
+                   End Sub)
+            Threading.Thread.Sleep(500)
+            Assert.Empty(unit.Received)
+        End Using
+    End Sub
 End Class
