@@ -418,7 +418,7 @@ Partial Public Class FMain
         SetLanguage()
 
         ' Defaults to 0 before FSelect runs. The dialog may change it, and a negative value after
-        ' it closes closes the form and ends the load there.
+        ' it ends closes the form and ends the load there.
         mApp.TypeEO = 0
         'Select TypeEO
         Dim selectdlg = New FSelect
