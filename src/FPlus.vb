@@ -501,8 +501,6 @@ Public Class FPlus
 
         Dim Logging As Integer
 
-        Dim Threshold As Integer
-
         '-- PLUS1 された領域を編集する --
         Dim response As Byte() = Nothing
         If mApp.mConn.GetResponse(mApp.pSys.EC_PLUS1, response) Then
