@@ -107,7 +107,7 @@ Public Class FAuto
     End Sub
 
 
-    Private Sub BtnSensorTx_Click(sender As Object, e As EventArgs) Handles BtnAutoTx.Click
+    Private Sub BtnAutoTx_Click(sender As Object, e As EventArgs) Handles BtnAutoTx.Click
         Dim sDat(22) As Byte
 
         sDat(0) = mApp.pSys.EC_AUTOSET
@@ -133,7 +133,7 @@ Public Class FAuto
     End Sub
 
 
-    Private Sub BtnSensorRx_Click(sender As Object, e As EventArgs) Handles BtnAutoRx.Click
+    Private Sub BtnAutoRx_Click(sender As Object, e As EventArgs) Handles BtnAutoRx.Click
         Dim sDat(22) As Byte
 
         ' Setting bit 7 of the same command code makes this a read request instead of a write.

@@ -279,7 +279,7 @@ Partial Public Class FMain
 
     End Sub
 
-    Private Sub CehckSensorFilter()
+    Private Sub CheckSensorFilter()
 
         Dim fsen As Integer
         Dim fhpf As Integer

@@ -540,12 +540,12 @@ Partial Public Class FMain
 
     Private Sub CmbMainHpf_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbMainHpf.SelectedIndexChanged
         mApp.pSys.Hpf = CType(sender, ComboBox).SelectedIndex
-        CehckSensorFilter()
+        CheckSensorFilter()
     End Sub
 
     Private Sub CmbMainLpf_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbMainLpf.SelectedIndexChanged
         mApp.pSys.Lpf = CType(sender, ComboBox).SelectedIndex
-        CehckSensorFilter()
+        CheckSensorFilter()
     End Sub
 
     Private Sub cmbSensorFreq_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbSensorFreq.SelectedIndexChanged
@@ -553,7 +553,7 @@ Partial Public Class FMain
         If (cb.SelectedIndex < 0) Then Return
 
         mApp.pSys.SensorFreq = cb.SelectedIndex
-        CehckSensorFilter()
+        CheckSensorFilter()
     End Sub
 
 
@@ -592,7 +592,7 @@ Partial Public Class FMain
         End If
     End Sub
 
-    Private Sub NumMainLogging_ValueChanged(sender As Object, e As EventArgs) Handles NudMainLogging.ValueChanged, NudMainLogging.Leave
+    Private Sub NudMainLogging_ValueChanged(sender As Object, e As EventArgs) Handles NudMainLogging.ValueChanged, NudMainLogging.Leave
         If Not IsNothing(mApp.pSys) Then
             Dim val As Integer = Convert.ToInt32(CType(sender, NumericUpDown).Value)
             ' Clamps to 0..200, while the device readback path clamps to 10..200.

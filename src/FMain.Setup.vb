@@ -383,7 +383,7 @@ Partial Public Class FMain
 
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub FMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' Requests 1 ms system timer resolution for this process.
         timeBeginPeriod(1)
         mApp.AppCulture = System.Globalization.CultureInfo.CurrentCulture

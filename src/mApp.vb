@@ -213,7 +213,7 @@ Module mApp
     Public swStartTimeout As New Stopwatch              '//データ取得時間(デバッグ表示用)
 #End Region
 
-#Region "<< 初期化（Form1_Load) >>"
+#Region "<< 初期化（FMain_Load) >>"
     ''' <summary>
     ''' Defaults are set first so that any key absent from the file keeps its default value. A
     ''' missing file and a failed read end the same way: defaults are restored and written back over
@@ -221,7 +221,7 @@ Module mApp
     ''' </summary>
     Public Sub AppInitial()
         pSys = New ClsVar()                         '//共有変数クラス生成
-        SetDefaltValue()                            '//デフォルト値設定
+        SetDefaultValue()                            '//デフォルト値設定
 
         '//ビルド情報を保存
         APPBUILD = IO.File.GetLastWriteTime(Application.ExecutablePath).ToString("MMdd.HHmm")
@@ -234,15 +234,15 @@ Module mApp
         sTitleName = Application.ProductName _
             & String.Format($" Ver.{Application.ProductVersion}")
         If My.Computer.FileSystem.FileExists(DEFFOLDER & "\" & DEFFILE) = False Then
-            SetDefaltValue()
+            SetDefaultValue()
             AccessDefaultFile(DEFFOLDER & "\" & DEFFILE, True)     '//設定ファイル無ければ作成
         Else
             If AccessDefaultFile(DEFFOLDER & "\" & DEFFILE, False) = False Then           '//パラメータ読込
-                SetDefaltValue()
+                SetDefaultValue()
                 AccessDefaultFile(DEFFOLDER & "\" & DEFFILE, True)     '//設定ファイル無ければ作成
             End If
             If pSys.PegasusAddr Is Nothing Then                                      'パラメータ値不足の場合=古いパラメータ読み込み
-                SetDefaltValue()
+                SetDefaultValue()
                 AccessDefaultFile(DEFFOLDER & "\" & DEFFILE, True)      '//設定ファイル無ければ作成
             End If
         End If
@@ -291,7 +291,7 @@ Module mApp
     End Function
     '//iniファイル入出力
     Public Function AccessDefaultFile(fname As String, sel As Boolean) As Boolean
-        Dim rtnFlug As Boolean = True
+        Dim rtnFlag As Boolean = True
         If sel = True Then                              '//Trueの場合ファイル書き込み
             Try
                 ' Encoding 0 is the system default ANSI code page, and Japanese keys are stored in
@@ -367,7 +367,7 @@ Module mApp
                 AppSettings.AppSettings.Save(DEFFOLDER & "\appsettings.ini")
             Catch ex As Exception
                 Console.WriteLine("AccessDefaultFile(Write):" & ex.Message)                           'デバックメッセージ
-                rtnFlug = False
+                rtnFlag = False
             End Try
 
         Else    '//Falseの場合ファイル読込
@@ -380,7 +380,7 @@ Module mApp
                     ' makes every existing file fail here, and AppInitial then overwrites the file
                     ' with defaults, so all saved settings and presets are lost on the next start.
                     If smbuf <> FILEVERSION Then                '//ファイルバージョン確認
-                        rtnFlug = False
+                        rtnFlag = False
                         ' Leaving the Using block through GoTo still closes the reader, but
                         ' appsettings.ini is not loaded on this path.
                         GoTo Lb_Ret
@@ -512,19 +512,19 @@ Module mApp
                 AppSettings.AppSettings.Load(DEFFOLDER & "\appsettings.ini")
             Catch ex As Exception
                 Console.WriteLine($"AccessDefaultFile(read:[{smbuf}]" & ex.Message)                           'デバックメッセージ
-                rtnFlug = False
+                rtnFlag = False
             End Try
 
         End If
 Lb_Ret:
         ' True only when the write or read finished without an exception and, for a read, the
         ' version line matched.
-        Return rtnFlug
+        Return rtnFlag
 
     End Function
 
     '//パラメータデフォルト値設定
-    Private Sub SetDefaltValue()
+    Private Sub SetDefaultValue()
         pSys.Gain = 2
         pSys.Threshold = 0
         pSys.Hpf = 1

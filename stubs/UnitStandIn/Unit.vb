@@ -115,7 +115,7 @@ Public Class Unit
         Put16(mComm2, 18, pcPort)
         mSendTo = Comm2EndPoint()
 
-        ' Touch sensor defaults as mApp.SetDefaltValue: count 0, threshold 246, energy 512, out 1.
+        ' Touch sensor defaults as mApp.SetDefaultValue: count 0, threshold 246, energy 512, out 1.
         mTouch(0) = EC_TOUCH
         Put16(mTouch, 2, 0)
         Put16(mTouch, 4, 246)
@@ -126,7 +126,7 @@ Public Class Unit
         mPlus3(3) = CByte(If(triggerPc, 1, 0))
         mPlus3(4) = &H10                        ' SD in use, no overwrite
 
-        ' Preset defaults as mApp.SetDefaltValue.
+        ' Preset defaults as mApp.SetDefaultValue.
         For p As Integer = 0 To 8
             Dim b1(FRAME_LEN - 1) As Byte
             b1(0) = EC_PLUS1
