@@ -784,7 +784,6 @@ Partial Public Class FMain
     End Sub
 
     Private Sub TxtEngMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtEngMax.PreviewKeyDown
-        Dim w As Boolean
     End Sub
 
     '-------------------------------------------------------------------------------

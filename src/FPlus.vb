@@ -499,8 +499,6 @@ Public Class FPlus
         Dim temp As Integer
         Dim value As Double
 
-        Dim Logging As Integer
-
         '-- PLUS1 された領域を編集する --
         Dim response As Byte() = Nothing
         If mApp.mConn.GetResponse(mApp.pSys.EC_PLUS1, response) Then

@@ -19,14 +19,14 @@ Namespace AppSettings
                 .ConnectType = 0 ' USB
                 .ConnectCom = "COM1"
                 .ConnectIp = "192.168.0.100"
-                .ConnectPort = CStr(10342)
-                .ConnectMyPort = CStr(10342)
+                .ConnectPort = "10342"
+                .ConnectMyPort = "10342"
 
                 .Screen = 1
 
                 ' Index 5 holds the time span of the graph in seconds, stored under the "time"
                 ' key.
-                .MAXVALUE(5) = CDbl(15) ' 15sec
+                .MAXVALUE(5) = 15 ' 15sec
                 .BackColor = Color.White
                 .ScaleColor = Color.Gray
                 .GLine = 0
@@ -41,12 +41,12 @@ Namespace AppSettings
                 .GDispHi(1) = 0
                 .GDispLo(1) = 1 ' Hide
 
-                .MAXVALUE(2) = CDbl(2500)   ' RMS 2500
+                .MAXVALUE(2) = 2500   ' RMS 2500
                 .GColor(2) = Color.Green
                 .GDispHi(2) = 0
                 .GDispLo(2) = 0
 
-                .MAXVALUE(4) = CDbl(2000) ' CNT 2000
+                .MAXVALUE(4) = 2000 ' CNT 2000
                 .GColor(4) = Color.Cyan
                 .GDispHi(4) = 0
                 .GDispLo(4) = 0
