@@ -87,9 +87,9 @@ Public MustInherit Class Conn
     End Sub
     ''' <summary>状態要求コマンド送信</summary>
     Public Sub RequestState()
-        ' Upper bound 22 gives 23 bytes, with the command in byte 0 and the checksum in byte
-        ' 22.
-        Dim buf(22) As Byte
+        ' Upper bound TXLENGTH (22) gives 23 bytes, with the command in byte 0 and the
+        ' checksum in byte 22.
+        Dim buf(mApp.pSys.TXLENGTH) As Byte
         buf(0) = mApp.pSys.EC_STATE
         Me.SendCommand(buf)
     End Sub
@@ -198,7 +198,7 @@ Public MustInherit Class Conn
                     Threading.Thread.Sleep(3000)
                     Continue While
                 End If
-                Dim buf1 As Byte() = New Byte(22) {}
+                Dim buf1 As Byte() = New Byte(mApp.pSys.TXLENGTH) {}
                 buf1(0) = mApp.pSys.EC_ASK
 
                 Call Me.SendCommand(buf1)

@@ -108,7 +108,7 @@ Public Class FAuto
 
 
     Private Sub BtnAutoTx_Click(sender As Object, e As EventArgs) Handles BtnAutoTx.Click
-        Dim sDat(22) As Byte
+        Dim sDat(mApp.pSys.TXLENGTH) As Byte
 
         sDat(0) = mApp.pSys.EC_AUTOSET
         sDat(2) = mApp.pSys.AutoGain
@@ -134,7 +134,7 @@ Public Class FAuto
 
 
     Private Sub BtnAutoRx_Click(sender As Object, e As EventArgs) Handles BtnAutoRx.Click
-        Dim sDat(22) As Byte
+        Dim sDat(mApp.pSys.TXLENGTH) As Byte
 
         ' Setting bit 7 of the same command code makes this a read request instead of a write.
         sDat(0) = mApp.pSys.EC_AUTOSET Or &H80

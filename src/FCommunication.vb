@@ -93,7 +93,7 @@ Public Class FCommunication
                 ' After a read of the COMM1 block, the COMM2 block is requested next with the read
                 ' bit set, so isRequest stays True. Its reply then fills the PC fields without a
                 ' message.
-                Dim mG(22) As Byte
+                Dim mG(mApp.pSys.TXLENGTH) As Byte
                 mG(0) = mApp.pSys.EC_COMM2 Or &H80
                 Call CommandOut(mG)
             End If
@@ -425,9 +425,9 @@ Public Class FCommunication
         ' A negative msgRet returns before anything is sent or the timeout is started.
         If FMain.msgRet < 0 Then Exit Sub
 
-        ' mG(22) declares 23 bytes, indices 0..22, which is the frame length used for every
+        ' mG(TXLENGTH) declares 23 bytes, indices 0..22, which is the frame length used for every
         ' command here.
-        Dim mG(22) As Byte
+        Dim mG(mApp.pSys.TXLENGTH) As Byte
         ip0 = CType(Val(Me.TxtPgsPort.Text), Integer)
 
         mG(0) = mApp.pSys.EC_COMM1
@@ -457,7 +457,7 @@ Public Class FCommunication
     Private Sub BtnComm1Rx_Click(sender As Object, e As EventArgs) Handles BtnComConfirm.Click
         '	送信バッファ設定
 
-        Dim mG(22) As Byte
+        Dim mG(mApp.pSys.TXLENGTH) As Byte
         ' A read request sends only the command byte with the read bit set, and the rest of the
         ' frame is left zero.
         mG(0) = mApp.pSys.EC_COMM1 Or &H80
@@ -482,7 +482,7 @@ Public Class FCommunication
         If FMain.msgRet < 0 Then Exit Sub
 
 
-        Dim mG(22) As Byte
+        Dim mG(mApp.pSys.TXLENGTH) As Byte
         ip0 = CType(Val(Me.TxtPcPort.Text), Integer)
 
         mG(0) = mApp.pSys.EC_COMM2
@@ -494,7 +494,7 @@ Public Class FCommunication
         mG(19) = CByte(ip0 And 255)
         ' The last byte of the frame, index 22, holds the value GetSumCheck returns for this
         ' frame. It is set after all other bytes and just before sending.
-        mG(22) = mFpga.GetSumCheck(mG, mG.Length - 1, -1)
+        mG(mApp.pSys.TXLENGTH) = mFpga.GetSumCheck(mG, mG.Length - 1, -1)
         Call CommandOut(mG)
 
         swResponse.Restart()
@@ -502,7 +502,7 @@ Public Class FCommunication
     End Sub
 
     Private Sub BtnComm2Rx_Click(sender As Object, e As EventArgs)
-        Dim mG(22) As Byte
+        Dim mG(mApp.pSys.TXLENGTH) As Byte
         mG(0) = mApp.pSys.EC_COMM2 Or &H80
         Call CommandOut(mG)
 

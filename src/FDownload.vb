@@ -199,7 +199,7 @@ Public Class FDownload
 
 
         ' 23-byte command buffer, indices 0 to 22; every command is sent at this full length.
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
@@ -279,7 +279,7 @@ Public Class FDownload
     ''' <returns>読みこみ状況</returns>
     Private Function LoadTouch() As Boolean
 
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
@@ -312,7 +312,7 @@ Public Class FDownload
     ''' <returns>読みこみ状況</returns>
     Private Function LoadPlus() As Boolean
 
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
@@ -422,7 +422,7 @@ Public Class FDownload
 
     Private Function SaveCommunication()
 
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
@@ -497,7 +497,7 @@ Public Class FDownload
 
     Private Function SaveTouch()
 
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 
@@ -530,7 +530,7 @@ Public Class FDownload
 
     Private Function SavePlus() As Boolean
 
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         Dim buff() As Byte = Nothing
         Dim sw As Stopwatch = New Stopwatch()
 

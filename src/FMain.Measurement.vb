@@ -235,7 +235,7 @@ Partial Public Class FMain
                 tmrLoggingStart.Stop()
 
                 ' A bound of 22 gives a 23-byte stop frame with only the command byte set.
-                Dim sStopCommand(0 To 22) As Byte
+                Dim sStopCommand(0 To mApp.pSys.TXLENGTH) As Byte
                 Array.Clear(sStopCommand, 0, sStopCommand.Length)
                 sStopCommand(0) = mApp.pSys.EC_STOP
 
@@ -282,7 +282,7 @@ Partial Public Class FMain
         ' One-shot: the logging command is sent once per start.
         tmrLoggingStart.Stop()
 
-        Dim sLoggingCommand(0 To 22) As Byte
+        Dim sLoggingCommand(0 To mApp.pSys.TXLENGTH) As Byte
         sLoggingCommand(0) = mApp.pSys.EC_LOGGING
         ' Byte 2 = 1. Byte 3 is the logging value in timer mode and 0 for continuous.
         sLoggingCommand(2) = 1
@@ -720,7 +720,7 @@ Partial Public Class FMain
         ' "abc" gives 100.
         w = Math.Floor(w)
         If w < 100 Then w = 100
-        If w > 5000 Then w = 5000
+        If w > mApp.VOLTMAX Then w = mApp.VOLTMAX
         CType(sender, TextBox).Text = w.ToString()
 
         Return w

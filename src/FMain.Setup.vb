@@ -494,7 +494,7 @@ Partial Public Class FMain
         mApp.melVer = 0
 
         ' switch to Setting mode
-        Dim fDat(22) As Byte
+        Dim fDat(mApp.pSys.TXLENGTH) As Byte
         fDat(0) = CByte(mApp.pSys.EC_TIME Or &H80)
         mFpga.SendCommand(fDat)
 

@@ -348,7 +348,7 @@ Public Class FPlus
     Private Sub btnRead12_Click(sender As Object, e As EventArgs) Handles btnRead12.Click
         ' Each frame is 23 bytes. Byte 0 is the command code, and OR-ing in &H80 marks a read
         ' request, while writes send the code as is. Byte 3 is the setting slot.
-        Dim lSend(22) As Byte
+        Dim lSend(mApp.pSys.TXLENGTH) As Byte
         lSend(0) = mApp.pSys.EC_PLUS1 Or &H80
         lSend(3) = PlusNumber
         IsRequest = True
@@ -364,7 +364,7 @@ Public Class FPlus
         swResponse.Restart()
     End Sub
     Private Sub btnRead3_Click(sender As Object, e As EventArgs) Handles btnRead3.Click
-        Dim lSend(22) As Byte
+        Dim lSend(mApp.pSys.TXLENGTH) As Byte
         lSend(0) = mApp.pSys.EC_PLUS3 Or &H80
 
         mFpga.SendCommand(lSend)
@@ -375,7 +375,7 @@ Public Class FPlus
     ''' Leave, which fires when this button takes focus.
     ''' </summary>
     Private Sub btnWrite12_Click(sender As Object, e As EventArgs) Handles btnWrite12.Click
-        Dim lSend(22) As Byte
+        Dim lSend(mApp.pSys.TXLENGTH) As Byte
 
         '   「しきい値1」のしきい値1設定コマンド
         lSend(0) = mApp.pSys.EC_PLUS1
@@ -459,7 +459,7 @@ Public Class FPlus
 
     End Sub
     Private Sub btnWrite3_Click(sender As Object, e As EventArgs) Handles btnWrite3.Click
-        Dim lSend(22) As Byte
+        Dim lSend(mApp.pSys.TXLENGTH) As Byte
         ' 0 selects the PIO trigger and 1 selects the PC trigger, matching how DisplayState reads
         ' MeasurementTrigger.
         Dim trigger As Byte = CByte(IIf(rbTriggerPio.Checked, 0, 1))
@@ -801,7 +801,7 @@ Public Class FPlus
         Dim value As Double
         ' Converts the mV shown in the control into raw counts. For example, 150 mV gives 245.7,
         ' which becomes 246. The result is clamped to 0..&H2000.
-        value = mv / 0.6104260774020266   '--- タッチの閾値計算用
+        value = mv / mApp.COEF_THRES   '--- タッチの閾値計算用
         value = Math.Max(value, 0)
         value = Math.Min(value, &H2000)
         Return CInt(value)
@@ -811,7 +811,7 @@ Public Class FPlus
         Dim retval As Double
         ' Converts counts back to mV. For example, 246 gives 150.16, which becomes 150. The result
         ' is clamped to the control's range.
-        retval = value * 0.6104260774020266   '--- タッチの閾値計算用
+        retval = value * mApp.COEF_THRES   '--- タッチの閾値計算用
         retval = Math.Max(retval, NudTouchThres.Minimum)
         retval = Math.Min(retval, NudTouchThres.Maximum)
         Return Math.Round(retval)
@@ -821,7 +821,7 @@ Public Class FPlus
         Dim value As Double
         ' The raw unit is 1/128 %. For example, 4.0 % gives 512. The result is clamped to
         ' 0..&H7FFF.
-        value = mv / 0.0078125
+        value = mv / mApp.COEF_ENGTHRES
         value = Math.Max(value, 0)
         value = Math.Min(value, &H7FFF)
         Return CInt(value)
@@ -831,7 +831,7 @@ Public Class FPlus
         Dim retval As Double
         ' For example, 512 gives 4.0 %. The result is clamped to the control's limits and rounded
         ' to one decimal, matching DecimalPlaces = 1.
-        retval = value * 0.0078125
+        retval = value * mApp.COEF_ENGTHRES
         retval = Math.Max(retval, NudTouchEngThres.Minimum)
         retval = Math.Min(retval, NudTouchEngThres.Maximum)
         Return Math.Round(retval, 1)

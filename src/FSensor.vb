@@ -112,7 +112,7 @@ Public Class FSensor
     'センサ信号チェック書き込み
     Private Sub BtnSensorTx_Click(sender As Object, e As EventArgs) Handles btnSensorTx.Click
         ' This makes 23 bytes (indices 0 to 22), and every byte not set stays zero.
-        Dim sndData(22) As Byte
+        Dim sndData(mApp.pSys.TXLENGTH) As Byte
         sndData(0) = pSys.EC_SENSOR                     'センサ信号チェック
         sndData(2) = IIf(chkSensor.Checked, 1, 0)       'センサ交換
         ' The index 0 to 3 is sent as the 0-based axis. Load selects index 0, so it is never -1.
@@ -124,7 +124,7 @@ Public Class FSensor
 
     'センサ信号チェック読み込み
     Private Sub BtnSensorRx_Click(sender As Object, e As EventArgs) Handles btnSensorRx.Click
-        Dim sndData(22) As Byte
+        Dim sndData(mApp.pSys.TXLENGTH) As Byte
         ' A read differs from a write only by bit 7 of the command byte.
         sndData(0) = pSys.EC_SENSOR Or &H80             'センサ信号チェック
         sndData(2) = IIf(chkSensor.Checked, 1, 0)       'センサ交換

@@ -136,7 +136,7 @@ Public Class FTime
     Private Sub BtnTimeRx_Click(sender As System.Object, e As System.EventArgs) Handles btnTimeRx.Click
 
         ' Index 22 as the upper bound gives a 23-byte message, bytes 0 to 22.
-        Dim mMessageSend(22) As Byte
+        Dim mMessageSend(mApp.pSys.TXLENGTH) As Byte
 
 
         ' The read request is EC_TIME with the top bit set. The write below sends plain EC_TIME.
@@ -153,7 +153,7 @@ Public Class FTime
 
     Private Sub BtnPcTime_Click(sender As System.Object, e As System.EventArgs) Handles btnPcTime.Click
 
-        Dim mMessageSend(22) As Byte
+        Dim mMessageSend(mApp.pSys.TXLENGTH) As Byte
         Dim tNow As DateTime
 
         tNow = Now

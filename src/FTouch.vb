@@ -32,13 +32,13 @@ Public Class FTouch
         ' Each raw threshold count is 0.6104260774020266 mV. Raw 246 shows as 150.16, rounded to
         ' 150 mV. The value is clamped first because setting NumericUpDown.Value outside
         ' Minimum..Maximum (0..5000) throws.
-        vKouho = mApp.pSys.TouchThres * 0.6104260774020266 ' （単位：mV）を入力
+        vKouho = mApp.pSys.TouchThres * mApp.COEF_THRES ' （単位：mV）を入力
         vKouho = Math.Max(vKouho, Convert.ToDouble(NudTouchThres.Minimum))
         vKouho = Math.Min(vKouho, Convert.ToDouble(NudTouchThres.Maximum))
         NudTouchThres.Value = CType(Math.Round(vKouho), Decimal)
         ' Each raw count is 1/128 %, so raw 512 shows as 4.0 %. The value is clamped to the
         ' control's default range of 0..100 and rounded to its one decimal place.
-        vKouho = mApp.pSys.TouchEngThres * 0.0078125 ' （単位：%）を入力
+        vKouho = mApp.pSys.TouchEngThres * mApp.COEF_ENGTHRES ' （単位：%）を入力
         vKouho = Math.Max(vKouho, Convert.ToDouble(NudTouchEngThres.Minimum))
         vKouho = Math.Min(vKouho, Convert.ToDouble(NudTouchEngThres.Maximum))
         NudTouchEngThres.Value = CType(Math.Round(vKouho, 1), Decimal)
@@ -63,7 +63,7 @@ Public Class FTouch
     End Sub
 
     Private Sub BtnTouchResd_Click(sender As Object, e As EventArgs) Handles BtnTouchResd.Click  '[読出し]ボタンのクリック中
-        Dim iniData As Byte() = New Byte(22) {}
+        Dim iniData As Byte() = New Byte(mApp.pSys.TXLENGTH) {}
         ' Setting bit 7 of the command byte makes this a read request. Write sends EC_TOUCH
         ' without it. The other 22 bytes stay zero.
         iniData(0) = CType(mApp.pSys.EC_TOUCH Or &H80, Byte)
@@ -72,7 +72,7 @@ Public Class FTouch
     End Sub
 
     Private Sub BtnTouchWrite_Click(sender As Object, e As EventArgs) Handles BtnTouchWrite.Click  '[書込み]ボタンのクリック中
-        Dim iniData As Byte() = New Byte(22) {}
+        Dim iniData As Byte() = New Byte(mApp.pSys.TXLENGTH) {}
         Dim vKouho As Integer
         iniData(0) = mApp.pSys.EC_TOUCH
         vKouho = mApp.pSys.TouchCount
@@ -90,7 +90,7 @@ Public Class FTouch
         iniData(9) = CType(vKouho And 255, Byte) '下位バイト
         ' The checksum goes in the last byte, index 22. It must be computed after every field
         ' above is filled.
-        iniData(22) = mFpga.GetSumCheck(iniData, mApp.pSys.TXLENGTH, -1)
+        iniData(mApp.pSys.TXLENGTH) = mFpga.GetSumCheck(iniData, mApp.pSys.TXLENGTH, -1)
         mFpga.SendCommand(iniData)
         ' This starts the one-second reply timeout that MonTimer_Tick checks.
         swResponse.Restart()
@@ -117,12 +117,12 @@ Public Class FTouch
             mApp.pSys.TouchCount = rData(2) * 256 + rData(3)
             NudTouchCount.Value = CType(mApp.pSys.TouchCount, Decimal)
             mApp.pSys.TouchThres = rData(4) * 256 + rData(5)
-            vData = mApp.pSys.TouchThres * 0.6104260774020266 ' （単位：mV）を入力
+            vData = mApp.pSys.TouchThres * mApp.COEF_THRES ' （単位：mV）を入力
             vData = Math.Max(vData, Convert.ToDouble(NudTouchThres.Minimum))
             vData = Math.Min(vData, Convert.ToDouble(NudTouchThres.Maximum))
             NudTouchThres.Value = CType(Math.Round(vData), Decimal)
             mApp.pSys.TouchEngThres = rData(6) * 256 + rData(7)
-            vData = mApp.pSys.TouchEngThres * 0.0078125 ' （単位：%）を入力
+            vData = mApp.pSys.TouchEngThres * mApp.COEF_ENGTHRES ' （単位：%）を入力
             vData = Math.Max(vData, Convert.ToDouble(NudTouchEngThres.Minimum))
             vData = Math.Min(vData, Convert.ToDouble(NudTouchEngThres.Maximum))
             NudTouchEngThres.Value = CType(Math.Round(vData, 1), Decimal)
@@ -163,7 +163,7 @@ Public Class FTouch
             ' This is the inverse of the mV scaling. 150 mV becomes 245.73, which converts to 246
             ' raw. The control's maximum of 5000 mV gives 8191, so the 8192 clamp is not reached
             ' from the control.
-            vData = Convert.ToDouble(CType(sender, NumericUpDown).Value) / 0.6104260774020266
+            vData = Convert.ToDouble(CType(sender, NumericUpDown).Value) / mApp.COEF_THRES
             vData = Math.Max(vData, 0)
             vData = Math.Min(vData, 8192)
             mApp.pSys.TouchThres = CType(vData, Integer)
@@ -179,7 +179,7 @@ Public Class FTouch
             Dim vData As Double
             ' This is the inverse of the 1/128 % scaling. 4.0 % becomes 512, and 100 % becomes
             ' 12800, below the 32767 clamp.
-            vData = Convert.ToDouble(CType(sender, NumericUpDown).Value) / 0.0078125
+            vData = Convert.ToDouble(CType(sender, NumericUpDown).Value) / mApp.COEF_ENGTHRES
             vData = Math.Max(vData, 0)
             vData = Math.Min(vData, 32767)
             mApp.pSys.TouchEngThres = CType(vData, Integer)

@@ -166,7 +166,7 @@ Public Class ConnUsb
                 ' Reads only what is missing to make 33 bytes. After a checksum failure the first
                 ' byte is dropped, so 32 remain and the next read asks for just 1, sliding one
                 ' byte at a time to regain packet alignment.
-                Dim len As Integer = 33 - dataAll.Count
+                Dim len As Integer = mApp.RxAELEN - dataAll.Count
                 ' Nothing is read until the missing bytes are buffered, so Read does not wait on
                 ' its timeout; the bytes already read wait for the next call.
                 If mPort.BytesToRead < len Then

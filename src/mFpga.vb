@@ -143,7 +143,7 @@ Module mFpga
             d = rsp(ptr) * 256 + rsp(ptr + 1)
             ' A rejected reading stops the block, but the earlier readings have already updated
             ' the peaks and may have been logged.
-            If d < 0 OrElse d > 5000 Then Return False
+            If d < 0 OrElse d > mApp.VOLTMAX Then Return False
             rAmp = Math.Floor(d)
             ptr += 2
             ' The 48-bit big-endian energy is built in a Double, which holds it exactly because it
@@ -159,7 +159,7 @@ Module mFpga
             ' The top two bits of the high byte are masked off, so the raw value can reach 16383
             ' before the 5000 limit rejects it.
             rRms = (rsp(ptr) And &H3F) * 256 + rsp(ptr + 1)
-            If rRms < 0 OrElse rRms > 5000 Then Return False
+            If rRms < 0 OrElse rRms > mApp.VOLTMAX Then Return False
             ptr += 2
             ptr += 2
             rCounts = rsp(ptr)
@@ -256,7 +256,7 @@ Module mFpga
         Dim slct As Integer = rsp(ptr) And &HF
         ptr += 1
         d = rsp(ptr) * 256 + rsp(ptr + 1)
-        If d < 0 OrElse d > 5000 Then Return False
+        If d < 0 OrElse d > mApp.VOLTMAX Then Return False
         rAmp = Math.Floor(d)
         ptr += 2
         d = rsp(ptr)
@@ -268,7 +268,7 @@ Module mFpga
         rEng = Math.Floor(d)
         ptr += 6
         rRms = (rsp(ptr) And &H3F) * 256 + rsp(ptr + 1)
-        If rRms < 0 OrElse rRms > 5000 Then Return False
+        If rRms < 0 OrElse rRms > mApp.VOLTMAX Then Return False
         ptr += 2
         ptr += 2
         rCounts = rsp(ptr)
@@ -424,7 +424,7 @@ Module mFpga
 
     Private Sub requestPlus2()
         ' Bytes 0 to 22, all zero except the code and the select number.
-        Dim cmd(22) As Byte
+        Dim cmd(mApp.pSys.TXLENGTH) As Byte
         cmd(0) = mApp.pSys.EC_PLUS2 Or &H80
         cmd(3) = mApp.pSys.SelectNo
         SendCommand(cmd)

@@ -31,7 +31,7 @@ Namespace AppSettings
                 .ScaleColor = Color.Gray
                 .GLine = 0
 
-                .MAXVALUE(0) = 5000 ' AMP 5000mV
+                .MAXVALUE(0) = VOLTMAX ' AMP 5000mV
                 .GColor(0) = Color.Blue
                 .GDispHi(0) = 1
                 .GDispLo(0) = 0
