@@ -129,9 +129,9 @@ Public Class FCommunication
         ' ConnectType is synced with the radio buttons before every send, so the stored type
         ' always matches the link the command went out on.
         If RbConnUsb.Checked = True Then
-            mApp.pSys.ConnectType = 0
+            mApp.pSys.ConnectType = ConnType.USB
         Else
-            mApp.pSys.ConnectType = 1
+            mApp.pSys.ConnectType = ConnType.LAN
         End If
 
         mFpga.SendCommand(buf)
@@ -148,7 +148,7 @@ Public Class FCommunication
     Private Sub DisplayItem()
         ' The radio buttons are set first, so their CheckedChanged picks mApp.mConn before any
         ' command is sent.
-        If mApp.pSys.ConnectType = 0 Then
+        If mApp.pSys.ConnectType = ConnType.USB Then
             RbConnUsb.Checked = True
         Else
             RbConnLan.Checked = True
@@ -239,9 +239,9 @@ Public Class FCommunication
         If RbConnUsb.Checked = True Then
             ' The timer is stopped before closing so no tick touches the form after it is gone.
             ' The chosen link type is saved even if nothing was sent.
-            mApp.pSys.ConnectType = 0
+            mApp.pSys.ConnectType = ConnType.USB
         Else
-            mApp.pSys.ConnectType = 1
+            mApp.pSys.ConnectType = ConnType.LAN
         End If
 
         Me.Close()

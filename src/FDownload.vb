@@ -363,13 +363,13 @@ Public Class FDownload
             End While
 
             If buff(4) <> 0 Then
-                mApp.sPlus(i).LoggingMode = 1
+                mApp.sPlus(i).LoggingMode = mApp.LOGGING_MODE.TIMER
                 ' A non-zero byte 4 means logging is on and is the interval, clamped to 10–200 (5
                 ' becomes 10, 250 becomes 200); zero turns logging off and leaves the stored
                 ' Logging value as it was.
                 mApp.sPlus(i).Logging = Math.Min(Math.Max(CInt(buff(4)), 10), 200)            '10以上200以下
             Else
-                mApp.sPlus(i).LoggingMode = 0
+                mApp.sPlus(i).LoggingMode = mApp.LOGGING_MODE.CONT
             End If
 
             mApp.sPlus(i).TxInterval = buff(5)
@@ -575,7 +575,7 @@ Public Class FDownload
             cmd(0) = mApp.pSys.EC_PLUS2
             cmd(3) = CByte(i)
             ' 0 means continuous logging, as LoadPlus reads it back.
-            cmd(4) = CByte(IIf(mApp.sPlus(i).LoggingMode = 1, mApp.sPlus(i).Logging, 0))
+            cmd(4) = CByte(IIf(mApp.sPlus(i).LoggingMode = mApp.LOGGING_MODE.TIMER, mApp.sPlus(i).Logging, 0))
             cmd(5) = CByte(mApp.sPlus(i).TxInterval)
 
             '分担

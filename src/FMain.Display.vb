@@ -16,7 +16,7 @@ Partial Public Class FMain
             Else
                 SetMeasState(MeasState.Meas)
             End If
-        ElseIf mApp.TypeEO = 1 AndAlso mApp.pSys.MeasurementTrigger = 0 AndAlso IsMeasuring Then
+        ElseIf mApp.TypeEO = mApp.TypePLUS AndAlso mApp.pSys.MeasurementTrigger = MeasTrigger.PIO AndAlso IsMeasuring Then
             SetMeasState(MeasState.Monitor)
         Else
             SetMeasState(MeasState.Idle)

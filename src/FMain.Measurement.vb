@@ -110,7 +110,7 @@ Partial Public Class FMain
             ' The logging command is only scheduled when saving is on and the trigger is 1. In
             ' every other case, including saving switched off, the modal INF_001 message is shown
             ' and blocks until closed.
-            If mApp.DataSaveFlag AndAlso mApp.pSys.MeasurementTrigger = 1 Then
+            If mApp.DataSaveFlag AndAlso mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then
                 If Not My.Computer.FileSystem.DirectoryExists(mApp.pSys.FOLDER) Then My.Computer.FileSystem.CreateDirectory(mApp.pSys.FOLDER)
                 tmrLoggingStart.Start()
             Else
@@ -134,14 +134,14 @@ Partial Public Class FMain
 
             mApp.mConn.ClearMeas()
 
-            If mApp.pSys.MeasurementTrigger = 1 Then
+            If mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then
 
                 Dim CrossMode As Integer
 
                 Dim sel As Integer = cmbSettingNo.SelectedIndex
                 ' IIf evaluates both branches. The combo index is used only when TypeEO is 1;
                 ' otherwise setting 0 is always sent.
-                mApp.fSettingNo = IIf(mApp.TypeEO = 1, sel, 0)
+                mApp.fSettingNo = IIf(mApp.TypeEO = mApp.TypePLUS, sel, 0)
 
                 ' A bound of 12 gives 13 bytes (0..12). Bytes 1, 2 and 12 stay zero.
                 Dim sCommand(12) As Byte
@@ -158,7 +158,7 @@ Partial Public Class FMain
                 If mApp.fSettingNo = 0 Then
                     sCommand(0) = mApp.pSys.EC_START                                               'CMD
                     sCommand(3) = mApp.fSettingNo                                                               'PLUS SEETING No.
-                    sCommand(4) = IIf(mApp.pSys.LoggingMode = 1, mApp.pSys.Logging, 0)                          'PLUS LOGGING(UINT8)
+                    sCommand(4) = IIf(mApp.pSys.LoggingMode = mApp.LOGGING_MODE.TIMER, mApp.pSys.Logging, 0)                          'PLUS LOGGING(UINT8)
                     sCommand(5) = mApp.pSys.TxInterval                                                          'PLUS INTERVAL No.
                     sCommand(6) = mApp.pSys.Apportion                                                           'PLUS APPORTION(UINT8)
                     sCommand(7) = mApp.pSys.Lpf                                                                 'PLUS LPF No.
@@ -173,21 +173,21 @@ Partial Public Class FMain
                     CrossMode = mApp.pSys.AxisSel * 16
                     ' Axis goes in the high nibble. The low nibble is 1 when Cross is 0 and 3
                     ' otherwise. Example: AxisSel 2, Cross 1 gives 32+3 = 35.
-                    sCommand(10) = CrossMode + CByte(IIf(mApp.pSys.Cross = 0, 1, 3))                           'PLUS AXIS(4BIT) + MODE(4BIT)          3:Touch Zero.Threshold 1:Zero
+                    sCommand(10) = CrossMode + CByte(IIf(mApp.pSys.Cross = mApp.CROSS_MODE.ZERO, 1, 3))                           'PLUS AXIS(4BIT) + MODE(4BIT)          3:Touch Zero.Threshold 1:Zero
                     sCommand(11) = 0                                                                            'Reserve
                 Else
                     Dim ps = mApp.sPlus(mApp.fSettingNo)
 
                     sCommand(0) = mApp.pSys.EC_START                                                 'CMD
                     sCommand(3) = mApp.fSettingNo                                                               'PLUS SEETING No.
-                    sCommand(4) = IIf(ps.LoggingMode = 1, ps.Logging, 0)                                        'PLUS LOGGING(UINT8)
+                    sCommand(4) = IIf(ps.LoggingMode = mApp.LOGGING_MODE.TIMER, ps.Logging, 0)                                        'PLUS LOGGING(UINT8)
                     sCommand(5) = ps.TxInterval                                                                 'PLUS INTERVAL No.
                     sCommand(6) = ps.Apportion                                                                  'PLUS APPORTION(UINT8)
                     sCommand(7) = ps.Lpf                                                                        'PLUS LPF No.
                     sCommand(8) = (ps.Hpf * 16) + ps.Gain                                                       'PLUS HPF(4BIT) + GAIN No.(4BIT)
                     sCommand(9) = CByte(System.Math.Round(ps.Threshold * 127 / 99)) Or 128                      'PLUS THRESHOLD(UINT8)   MSB=1
                     CrossMode = ps.AxisSel * 16
-                    sCommand(10) = CrossMode + CByte(IIf(ps.Cross = 0, 1, 3))                                   'PLUS AXIS(4BIT) + MODE(4BIT)          3:Touch Zero.Threshold 1:Zero
+                    sCommand(10) = CrossMode + CByte(IIf(ps.Cross = mApp.CROSS_MODE.ZERO, 1, 3))                                   'PLUS AXIS(4BIT) + MODE(4BIT)          3:Touch Zero.Threshold 1:Zero
                     sCommand(11) = 0                                                                            'Reserve
                 End If
 
@@ -231,7 +231,7 @@ Partial Public Class FMain
         Else
             ' With trigger 1 the stop goes to the device and the pending logging timer is
             ' cancelled. Otherwise only the receive side is told to stop.
-            If mApp.pSys.MeasurementTrigger = 1 Then
+            If mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then
                 tmrLoggingStart.Stop()
 
                 ' A bound of 22 gives a 23-byte stop frame with only the command byte set.
@@ -286,8 +286,8 @@ Partial Public Class FMain
         sLoggingCommand(0) = mApp.pSys.EC_LOGGING
         ' Byte 2 = 1. Byte 3 is the logging value in timer mode and 0 for continuous.
         sLoggingCommand(2) = 1
-        If mApp.pSys.MeasurementTrigger = 1 Then
-            sLoggingCommand(3) = IIf(mApp.pSys.LoggingMode = 1, mApp.pSys.Logging, 0)   'PLUS LOGGING(Uint8)
+        If mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then
+            sLoggingCommand(3) = IIf(mApp.pSys.LoggingMode = mApp.LOGGING_MODE.TIMER, mApp.pSys.Logging, 0)   'PLUS LOGGING(Uint8)
         Else
         End If
 
@@ -311,7 +311,7 @@ Partial Public Class FMain
         End If
 
         Dim rsp() As Byte = Nothing
-        If mApp.TypeEO = 1 Then
+        If mApp.TypeEO = mApp.TypePLUS Then
             If mApp.mConn.GetResponse(mApp.pSys.EC_START, rsp) Then
                 Dim t As Integer
                 t = rsp(3)
@@ -384,7 +384,7 @@ Partial Public Class FMain
 
         ' For TypeEO 0 the state comes from StdState. For TypeEO 1 it comes from the state reply
         ' through UpdatePegasusState.
-        If mApp.TypeEO = 0 Then
+        If mApp.TypeEO = mApp.TypePEGASUS Then
             UpdateMeasState(mApp.pSys.StdState)
         End If
 
@@ -915,7 +915,7 @@ Partial Public Class FMain
         ' The file number is big-endian in bytes 7 and 8. Example: 1, 44 gives 300.
         Dim preFileNo As Integer = rsp(7) * 256 + rsp(8)
 
-        If mApp.TypeEO = 1 Then    ' MPU-P1C
+        If mApp.TypeEO = mApp.TypePLUS Then    ' MPU-P1C
             UpdateMeasState(standby)
         End If
         RedrawState(preAcc, standby, Meas_1, Meas_2, errCode, preFileNo)

@@ -312,7 +312,7 @@ Partial Public Class FMain
         mApp.pSys.Cross = cmbMainCounts.SelectedIndex
         mApp.pSys.TxInterval = cmbMainInterval.SelectedIndex
         ' For type 0 the axis combo is hidden, and AxisSel keeps its previous value.
-        If mApp.TypeEO = 0 Then
+        If mApp.TypeEO = mApp.TypePEGASUS Then
         Else
             mApp.pSys.AxisSel = cmbMainAxis.SelectedIndex
         End If
@@ -419,7 +419,7 @@ Partial Public Class FMain
 
         ' Defaults to 0 before FSelect runs. The dialog may change it, and a negative value after
         ' it ends closes the form and ends the load there.
-        mApp.TypeEO = 0
+        mApp.TypeEO = mApp.TypePEGASUS
         'Select TypeEO
         Dim selectdlg = New FSelect
         selectdlg.ShowDialog()
@@ -432,7 +432,7 @@ Partial Public Class FMain
 
         ' Type 0 hides the Pegasus Plus menu and the setting number; any other type hides the
         ' touch sensor menu. The axis selector is hidden in both.
-        If mApp.TypeEO = 0 Then
+        If mApp.TypeEO = mApp.TypePEGASUS Then
             PegasusPlusPToolStripMenuItem.Visible = False
             LblSettingNo.Visible = False
             cmbSettingNo.Visible = False
@@ -489,7 +489,7 @@ Partial Public Class FMain
 
         ' ConnectType 0 selects USB, any other value LAN. Both connections were opened above
         ' either way.
-        mApp.mConn = IIf(mApp.pSys.ConnectType = 0, mApp.mConnUsb, mApp.mConnLan)
+        mApp.mConn = IIf(mApp.pSys.ConnectType = ConnType.USB, mApp.mConnUsb, mApp.mConnLan)
 
         mApp.melVer = 0
 
@@ -516,7 +516,7 @@ Partial Public Class FMain
 
         RequestState(True)
 
-        If mApp.TypeEO = 1 Then
+        If mApp.TypeEO = mApp.TypePLUS Then
             pnlPlus.Visible = True
         Else
             pnlPlus.Visible = False

@@ -294,8 +294,8 @@ Public Class FPlus
     End Sub
     Private Sub DisplayState()
         ' 計測トリガ
-        If mApp.pSys.MeasurementTrigger = 0 Then rbTriggerPio.Checked = True
-        If mApp.pSys.MeasurementTrigger = 1 Then rbTriggerPc.Checked = True
+        If mApp.pSys.MeasurementTrigger = MeasTrigger.PIO Then rbTriggerPio.Checked = True
+        If mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then rbTriggerPc.Checked = True
 
         ' SD
         chkUseSd.Checked = (mApp.pSys.UseSd <> 0)
@@ -425,7 +425,7 @@ Public Class FPlus
 
         ' Byte 4 carries both logging fields. 0 means continuous mode. Any other value is the
         ' timer in 0.1 s steps (10..200). The reply parser reads it back the same way.
-        lSend(4) = CType(IIf(mApp.sPlus(PlusNumber).LoggingMode = 1, CByte(mApp.sPlus(PlusNumber).Logging), 0), Byte)
+        lSend(4) = CType(IIf(mApp.sPlus(PlusNumber).LoggingMode = mApp.LOGGING_MODE.TIMER, CByte(mApp.sPlus(PlusNumber).Logging), 0), Byte)
         lSend(5) = mApp.sPlus(PlusNumber).TxInterval
         lSend(6) = mApp.sPlus(PlusNumber).Apportion
         lSend(7) = mApp.sPlus(PlusNumber).Lpf
@@ -561,10 +561,10 @@ Public Class FPlus
 
                 ' ロギング・タイマー除く
                 If response(4) <> 0 Then
-                    mApp.sPlus(temp).LoggingMode = 1
+                    mApp.sPlus(temp).LoggingMode = mApp.LOGGING_MODE.TIMER
                     mApp.sPlus(temp).Logging = Math.Min(Math.Max(CInt(response(4)), 10), 200)
                 Else
-                    mApp.sPlus(temp).LoggingMode = 0
+                    mApp.sPlus(temp).LoggingMode = mApp.LOGGING_MODE.CONT
                 End If
 
                 mApp.sPlus(temp).TxInterval = response(5)

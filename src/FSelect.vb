@@ -21,12 +21,12 @@ Public Class FSelect
 
     Private Sub BtnUno_Click(sender As Object, e As EventArgs) Handles btnUno.Click
         ' 0 is btnUno, 1 btnQuattro, -1 Exit; closing by the title bar leaves TypeEO unchanged.
-        mApp.TypeEO = 0
+        mApp.TypeEO = mApp.TypePEGASUS
         Close()
     End Sub
 
     Private Sub BtnQuattro_Click(sender As Object, e As EventArgs) Handles btnQuattro.Click
-        mApp.TypeEO = 1
+        mApp.TypeEO = mApp.TypePLUS
         Close()
     End Sub
 

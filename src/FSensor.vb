@@ -17,10 +17,10 @@ Public Class FSensor
     Private Sub Setting_Load(sender As Object, e As EventArgs) Handles Me.Load
         SetLanguage()                       '言語設定
 
-        If TypeEO = 0 Then
+        If TypeEO = TypePEGASUS Then
             lblAxis.Visible = False
             cmbAxis.Visible = False
-        ElseIf TypeEO = 1 Then
+        ElseIf TypeEO = TypePLUS Then
 
         End If
         ' This is set before the first send so the axis byte is always valid.

@@ -113,7 +113,7 @@ Module mDisplay
                                      ' Only continuous measurement waits for the stop
                                      ' acknowledgement here; in other modes only IsReceiveStop
                                      ' ends this loop.
-                                     If pSys.MeasurementTrigger = 1 Then
+                                     If pSys.MeasurementTrigger = MeasTrigger.PC Then
                                          ' 連続測定の場合
                                          If stop_msg Is Nothing AndAlso mConn.GetResponse(pSys.EC_STOP, stop_msg) Then
                                              ' 停止指示に対する応答を受信した場合

@@ -16,7 +16,7 @@ Namespace AppSettings
             If pSys Is Nothing Then Exit Sub
             With pSys
 
-                .ConnectType = 0 ' USB
+                .ConnectType = ConnType.USB
                 .ConnectCom = "COM1"
                 .ConnectIp = "192.168.0.100"
                 .ConnectPort = "10342"
