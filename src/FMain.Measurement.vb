@@ -569,12 +569,12 @@ Partial Public Class FMain
         mApp.pSys.TxInterval = CType(sender, ComboBox).SelectedIndex
 
         'Energy max 変更
-        mApp.pSys.MAXVALUE(1) = mApp.pSys.MAXENERGY(mApp.pSys.TxInterval)
-        TxtEngMax.Text = mApp.pSys.MAXVALUE(1)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY) = mApp.pSys.MAXENERGY(mApp.pSys.TxInterval)
+        TxtEngMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY)
 
         'Counts max 変更
-        mApp.pSys.MAXVALUE(4) = mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval)
-        TxtCtMax.Text = mApp.pSys.MAXVALUE(4)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS) = mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval)
+        TxtCtMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS)
     End Sub
 
     Private Sub NudMainApportion_ValueChanged(sender As Object, e As EventArgs) Handles nudMainApportion.ValueChanged, nudMainApportion.Leave
@@ -617,7 +617,7 @@ Partial Public Class FMain
         If w > 100 Then w = 100
 
         CType(sender, TextBox).Text = w
-        mApp.pSys.MAXVALUE(5) = w
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.TIME) = w
     End Sub
 
     Private Sub TxtMaxTime_Leave(sender As Object, e As EventArgs) Handles TxtMaxTime.Leave
@@ -727,22 +727,22 @@ Partial Public Class FMain
     End Function
 
     Private Sub TxtAmpMax_Leave(sender As Object, e As EventArgs) Handles TxtAmpMax.Leave
-        mApp.pSys.MAXVALUE(0) = AmpRmsCheck(sender)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.AMPLITUDE) = AmpRmsCheck(sender)
     End Sub
 
     Private Sub TxtAmpMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtAmpMax.PreviewKeyDown
         If e.KeyCode = Keys.Enter Then
-            mApp.pSys.MAXVALUE(0) = AmpRmsCheck(sender)
+            mApp.pSys.MAXVALUE(mApp.EGRAPH.AMPLITUDE) = AmpRmsCheck(sender)
         End If
     End Sub
 
     Private Sub TxtRmsMax_Leave(sender As Object, e As EventArgs) Handles TxtRmsMax.Leave
-        mApp.pSys.MAXVALUE(2) = AmpRmsCheck(sender)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.RMS) = AmpRmsCheck(sender)
     End Sub
 
     Private Sub TxtRmsMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtRmsMax.PreviewKeyDown
         If e.KeyCode = Keys.Enter Then
-            mApp.pSys.MAXVALUE(2) = AmpRmsCheck(sender)
+            mApp.pSys.MAXVALUE(mApp.EGRAPH.RMS) = AmpRmsCheck(sender)
         End If
 
     End Sub
@@ -777,10 +777,10 @@ Partial Public Class FMain
     End Sub
 
     Private Sub TxtEngMax_Leave(sender As Object, e As EventArgs) Handles TxtEngMax.Leave
-        mApp.pSys.MAXVALUE(1) = EnergyCheck(sender, True)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY) = EnergyCheck(sender, True)
         ' The edited maximum is also stored for the current interval, so it returns when that
         ' interval is selected again.
-        mApp.pSys.MAXENERGY(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(1)
+        mApp.pSys.MAXENERGY(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY)
     End Sub
 
     Private Sub TxtEngMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtEngMax.PreviewKeyDown
@@ -801,12 +801,12 @@ Partial Public Class FMain
     End Function
 
     Private Sub TxtdBMax_Leave(sender As Object, e As EventArgs) Handles TxtdBMax.Leave
-        mApp.pSys.MAXVALUE(3) = AmplitudeDBCheck(sender)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.DB) = AmplitudeDBCheck(sender)
     End Sub
 
     Private Sub TxtdBMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtdBMax.PreviewKeyDown
         If e.KeyCode = Keys.Enter Then
-            mApp.pSys.MAXVALUE(3) = AmplitudeDBCheck(sender)
+            mApp.pSys.MAXVALUE(mApp.EGRAPH.DB) = AmplitudeDBCheck(sender)
         End If
     End Sub
 
@@ -833,15 +833,15 @@ Partial Public Class FMain
     End Function
 
     Private Sub TxtCtMax_Leave(sender As Object, e As EventArgs) Handles TxtCtMax.Leave
-        mApp.pSys.MAXVALUE(4) = CountsCheck(sender)
-        mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(4)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS) = CountsCheck(sender)
+        mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS)
 
     End Sub
 
     Private Sub TxtCtMax_PreviewKeyDown(sender As Object, e As PreviewKeyDownEventArgs) Handles TxtCtMax.PreviewKeyDown
         If e.KeyCode = Keys.Enter Then
-            mApp.pSys.MAXVALUE(4) = CountsCheck(sender)
-            mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(4)
+            mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS) = CountsCheck(sender)
+            mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval) = mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS)
         End If
     End Sub
 

@@ -164,34 +164,34 @@ Partial Public Class FMain
             RbDrawDot.Checked = True
         End If
         'Draw Hi,Lo
-        ChkAmpDrawHi.Checked = IIf(mApp.pSys.GDispHi(0) <> 0, True, False)
-        ChkEngDrawHi.Checked = IIf(mApp.pSys.GDispHi(1) <> 0, True, False)
-        ChkRmsDrawHi.Checked = IIf(mApp.pSys.GDispHi(2) <> 0, True, False)
-        ChkdBDrawHi.Checked = IIf(mApp.pSys.GDispHi(3) <> 0, True, False)
-        ChkCtDrawHi.Checked = IIf(mApp.pSys.GDispHi(4) <> 0, True, False)
-        ChkAmpDrawLo.Checked = IIf(mApp.pSys.GDispLo(0) <> 0, True, False)
-        ChkEngDrawLo.Checked = IIf(mApp.pSys.GDispLo(1) <> 0, True, False)
-        ChkRmsDrawLo.Checked = IIf(mApp.pSys.GDispLo(2) <> 0, True, False)
-        ChkdBDrawLo.Checked = IIf(mApp.pSys.GDispLo(3) <> 0, True, False)
-        ChkCtDrawLo.Checked = IIf(mApp.pSys.GDispLo(4) <> 0, True, False)
+        ChkAmpDrawHi.Checked = IIf(mApp.pSys.GDispHi(mApp.EGRAPH.AMPLITUDE) <> 0, True, False)
+        ChkEngDrawHi.Checked = IIf(mApp.pSys.GDispHi(mApp.EGRAPH.ENERGY) <> 0, True, False)
+        ChkRmsDrawHi.Checked = IIf(mApp.pSys.GDispHi(mApp.EGRAPH.RMS) <> 0, True, False)
+        ChkdBDrawHi.Checked = IIf(mApp.pSys.GDispHi(mApp.EGRAPH.DB) <> 0, True, False)
+        ChkCtDrawHi.Checked = IIf(mApp.pSys.GDispHi(mApp.EGRAPH.COUNTS) <> 0, True, False)
+        ChkAmpDrawLo.Checked = IIf(mApp.pSys.GDispLo(mApp.EGRAPH.AMPLITUDE) <> 0, True, False)
+        ChkEngDrawLo.Checked = IIf(mApp.pSys.GDispLo(mApp.EGRAPH.ENERGY) <> 0, True, False)
+        ChkRmsDrawLo.Checked = IIf(mApp.pSys.GDispLo(mApp.EGRAPH.RMS) <> 0, True, False)
+        ChkdBDrawLo.Checked = IIf(mApp.pSys.GDispLo(mApp.EGRAPH.DB) <> 0, True, False)
+        ChkCtDrawLo.Checked = IIf(mApp.pSys.GDispLo(mApp.EGRAPH.COUNTS) <> 0, True, False)
         'File Color
-        Dim col As Color = mApp.pSys.GColor(0)
+        Dim col As Color = mApp.pSys.GColor(mApp.EGRAPH.AMPLITUDE)
         ChkAmpDrawHi.ForeColor = col
         ChkAmpDrawLo.ForeColor = col
         BtnAmpColor.ForeColor = col
-        col = mApp.pSys.GColor(1)
+        col = mApp.pSys.GColor(mApp.EGRAPH.ENERGY)
         ChkEngDrawHi.ForeColor = col
         ChkEngDrawLo.ForeColor = col
         BtnEngColor.ForeColor = col
-        col = mApp.pSys.GColor(2)
+        col = mApp.pSys.GColor(mApp.EGRAPH.RMS)
         ChkRmsDrawHi.ForeColor = col
         ChkRmsDrawLo.ForeColor = col
         BtnRmsColor.ForeColor = col
-        col = mApp.pSys.GColor(3)
+        col = mApp.pSys.GColor(mApp.EGRAPH.DB)
         ChkdBDrawHi.ForeColor = col
         ChkdBDrawLo.ForeColor = col
         BtndBColor.ForeColor = col
-        col = mApp.pSys.GColor(4)
+        col = mApp.pSys.GColor(mApp.EGRAPH.COUNTS)
         ChkCtDrawHi.ForeColor = col
         ChkCtDrawLo.ForeColor = col
         BtnCtColor.ForeColor = col
@@ -199,16 +199,16 @@ Partial Public Class FMain
         BtnBackColor.ForeColor = mApp.pSys.BackColor
         BtnScaleColor.ForeColor = mApp.pSys.ScaleColor
         ' max
-        TxtAmpMax.Text = mApp.pSys.MAXVALUE(0)
+        TxtAmpMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.AMPLITUDE)
         ' Energy and Counts maxima are overwritten from tables indexed by TxInterval, whatever was
         ' stored. So TxInterval must be a valid index into MAXENERGY and MAXCOUNTS.
-        mApp.pSys.MAXVALUE(1) = mApp.pSys.MAXENERGY(mApp.pSys.TxInterval)
-        TxtEngMax.Text = mApp.pSys.MAXVALUE(1)
-        TxtRmsMax.Text = mApp.pSys.MAXVALUE(2)
-        TxtdBMax.Text = mApp.pSys.MAXVALUE(3)
-        mApp.pSys.MAXVALUE(4) = mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval)
-        TxtCtMax.Text = mApp.pSys.MAXVALUE(4)
-        TxtMaxTime.Text = mApp.pSys.MAXVALUE(5)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY) = mApp.pSys.MAXENERGY(mApp.pSys.TxInterval)
+        TxtEngMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY)
+        TxtRmsMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.RMS)
+        TxtdBMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.DB)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS) = mApp.pSys.MAXCOUNTS(mApp.pSys.TxInterval)
+        TxtCtMax.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS)
+        TxtMaxTime.Text = mApp.pSys.MAXVALUE(mApp.EGRAPH.TIME)
         ChkHeader.Checked = IIf(mApp.pSys.HeaderAdd <> 0, True, False)
         TxtHeader.Text = mApp.pSys.HeaderString
         cmbSensorFreq.SelectedIndex = mApp.pSys.SensorFreq
@@ -277,21 +277,21 @@ Partial Public Class FMain
     Private Sub GetShowColor()
         ' Colours are read from the Hi check boxes only; ItemLoad keeps Lo and the buttons in the
         ' same colour.
-        mApp.pSys.GColor(0) = ChkAmpDrawHi.ForeColor
-        mApp.pSys.GColor(1) = ChkEngDrawHi.ForeColor
-        mApp.pSys.GColor(2) = ChkRmsDrawHi.ForeColor
-        mApp.pSys.GColor(3) = ChkdBDrawHi.ForeColor
-        mApp.pSys.GColor(4) = ChkCtDrawHi.ForeColor
-        mApp.pSys.GDispHi(0) = IIf(ChkAmpDrawHi.Checked, 1, 0)
-        mApp.pSys.GDispHi(1) = IIf(ChkEngDrawHi.Checked, 1, 0)
-        mApp.pSys.GDispHi(2) = IIf(ChkRmsDrawHi.Checked, 1, 0)
-        mApp.pSys.GDispHi(3) = IIf(ChkdBDrawHi.Checked, 1, 0)
-        mApp.pSys.GDispHi(4) = IIf(ChkCtDrawHi.Checked, 1, 0)
-        mApp.pSys.GDispLo(0) = IIf(ChkAmpDrawLo.Checked, 1, 0)
-        mApp.pSys.GDispLo(1) = IIf(ChkEngDrawLo.Checked, 1, 0)
-        mApp.pSys.GDispLo(2) = IIf(ChkRmsDrawLo.Checked, 1, 0)
-        mApp.pSys.GDispLo(3) = IIf(ChkdBDrawLo.Checked, 1, 0)
-        mApp.pSys.GDispLo(4) = IIf(ChkCtDrawLo.Checked, 1, 0)
+        mApp.pSys.GColor(mApp.EGRAPH.AMPLITUDE) = ChkAmpDrawHi.ForeColor
+        mApp.pSys.GColor(mApp.EGRAPH.ENERGY) = ChkEngDrawHi.ForeColor
+        mApp.pSys.GColor(mApp.EGRAPH.RMS) = ChkRmsDrawHi.ForeColor
+        mApp.pSys.GColor(mApp.EGRAPH.DB) = ChkdBDrawHi.ForeColor
+        mApp.pSys.GColor(mApp.EGRAPH.COUNTS) = ChkCtDrawHi.ForeColor
+        mApp.pSys.GDispHi(mApp.EGRAPH.AMPLITUDE) = IIf(ChkAmpDrawHi.Checked, 1, 0)
+        mApp.pSys.GDispHi(mApp.EGRAPH.ENERGY) = IIf(ChkEngDrawHi.Checked, 1, 0)
+        mApp.pSys.GDispHi(mApp.EGRAPH.RMS) = IIf(ChkRmsDrawHi.Checked, 1, 0)
+        mApp.pSys.GDispHi(mApp.EGRAPH.DB) = IIf(ChkdBDrawHi.Checked, 1, 0)
+        mApp.pSys.GDispHi(mApp.EGRAPH.COUNTS) = IIf(ChkCtDrawHi.Checked, 1, 0)
+        mApp.pSys.GDispLo(mApp.EGRAPH.AMPLITUDE) = IIf(ChkAmpDrawLo.Checked, 1, 0)
+        mApp.pSys.GDispLo(mApp.EGRAPH.ENERGY) = IIf(ChkEngDrawLo.Checked, 1, 0)
+        mApp.pSys.GDispLo(mApp.EGRAPH.RMS) = IIf(ChkRmsDrawLo.Checked, 1, 0)
+        mApp.pSys.GDispLo(mApp.EGRAPH.DB) = IIf(ChkdBDrawLo.Checked, 1, 0)
+        mApp.pSys.GDispLo(mApp.EGRAPH.COUNTS) = IIf(ChkCtDrawLo.Checked, 1, 0)
 
         If RbDrawLine.Checked Then
             mApp.pSys.GLine = 0
@@ -325,12 +325,12 @@ Partial Public Class FMain
         mApp.pSys.ScaleColor = BtnScaleColor.ForeColor
         ' Val stops at the first non-numeric character, so "12abc" stores 12 and "abc" or empty
         ' text stores 0.
-        mApp.pSys.MAXVALUE(0) = Val(TxtAmpMax.Text)
-        mApp.pSys.MAXVALUE(1) = Val(TxtEngMax.Text)
-        mApp.pSys.MAXVALUE(2) = Val(TxtRmsMax.Text)
-        mApp.pSys.MAXVALUE(3) = Val(TxtdBMax.Text)
-        mApp.pSys.MAXVALUE(4) = Val(TxtCtMax.Text)
-        mApp.pSys.MAXVALUE(5) = Val(TxtMaxTime.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.AMPLITUDE) = Val(TxtAmpMax.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.ENERGY) = Val(TxtEngMax.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.RMS) = Val(TxtRmsMax.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.DB) = Val(TxtdBMax.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.COUNTS) = Val(TxtCtMax.Text)
+        mApp.pSys.MAXVALUE(mApp.EGRAPH.TIME) = Val(TxtMaxTime.Text)
         mApp.pSys.HeaderAdd = IIf(ChkHeader.Checked, 1, 0)
         mApp.pSys.HeaderString = TxtHeader.Text
 

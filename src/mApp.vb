@@ -550,17 +550,17 @@ Lb_Ret:
         pSys.MelsecAddr = "192.168.0.200"
         pSys.MelsecPort = pSys.ConnectPort        'PEGASUS設定値に"10342"になっていること()
 
-        pSys.MAXVALUE(0) = VOLTMAX          '(mV)
-        pSys.MAXVALUE(1) = 10000000.0       'Energyの最大値 ()
-        pSys.MAXVALUE(2) = 2500             'RMSの最大値 ()
-        pSys.MAXVALUE(3) = 100              'dBの最大値 ()
-        pSys.MAXVALUE(4) = 2000             'Countsの最大値 ()
-        pSys.MAXVALUE(5) = 15.0             '時間の最大値 ()
+        pSys.MAXVALUE(EGRAPH.AMPLITUDE) = VOLTMAX          '(mV)
+        pSys.MAXVALUE(EGRAPH.ENERGY) = 10000000.0       'Energyの最大値 ()
+        pSys.MAXVALUE(EGRAPH.RMS) = 2500             'RMSの最大値 ()
+        pSys.MAXVALUE(EGRAPH.DB) = 100              'dBの最大値 ()
+        pSys.MAXVALUE(EGRAPH.COUNTS) = 2000             'Countsの最大値 ()
+        pSys.MAXVALUE(EGRAPH.TIME) = 15.0             '時間の最大値 ()
 
         '//1023<< Energyの値範囲を14bit化 >>1023
         '//Byte0:D13～D8、Byte1:D7～D0、FE:エネルギー倍率設定(00/01/10/11)
-        pSys.MAXENERGY(0) = pSys.MAXVALUE(1)
-        pSys.MAXCOUNTS(0) = pSys.MAXVALUE(4)
+        pSys.MAXENERGY(0) = pSys.MAXVALUE(EGRAPH.ENERGY)
+        pSys.MAXCOUNTS(0) = pSys.MAXVALUE(EGRAPH.COUNTS)
         ' Builds 17 limit steps as a running product of the first 16 BAITABLE factors. Energy goes
         ' 1e7, 1e8, 2e8, 5e8, 1e9 and so on; counts go 2000, 20000, 40000, 100000, 200000 and so
         ' on. MAXENERGY and MAXCOUNTS need at least 17 elements.
@@ -568,21 +568,21 @@ Lb_Ret:
             pSys.MAXENERGY(sNo + 1) = pSys.MAXENERGY(sNo) * BAITABLE(sNo)
             pSys.MAXCOUNTS(sNo + 1) = pSys.MAXCOUNTS(sNo) * BAITABLE(sNo)
         Next
-        pSys.GColor(0) = Color.Blue       'ch1 old Color.Blue
-        pSys.GColor(1) = Color.Red        'ch2
-        pSys.GColor(2) = Color.Green      'ch3
-        pSys.GColor(3) = Color.Yellow     'ch4
-        pSys.GColor(4) = Color.Cyan       'ch5
-        pSys.GDispHi(0) = 1               'ch1 Old=1
-        pSys.GDispHi(1) = False           'ch2
-        pSys.GDispHi(2) = False           'ch3
-        pSys.GDispHi(3) = False           'ch4
-        pSys.GDispHi(4) = False           'ch5
-        pSys.GDispLo(0) = 0               'ch1 Old=1
-        pSys.GDispLo(1) = 1               'ch2
-        pSys.GDispLo(2) = 0               'ch3
-        pSys.GDispLo(3) = 0               'ch4
-        pSys.GDispLo(4) = 0               'ch5
+        pSys.GColor(EGRAPH.AMPLITUDE) = Color.Blue       'ch1 old Color.Blue
+        pSys.GColor(EGRAPH.ENERGY) = Color.Red        'ch2
+        pSys.GColor(EGRAPH.RMS) = Color.Green      'ch3
+        pSys.GColor(EGRAPH.DB) = Color.Yellow     'ch4
+        pSys.GColor(EGRAPH.COUNTS) = Color.Cyan       'ch5
+        pSys.GDispHi(EGRAPH.AMPLITUDE) = 1               'ch1 Old=1
+        pSys.GDispHi(EGRAPH.ENERGY) = False           'ch2
+        pSys.GDispHi(EGRAPH.RMS) = False           'ch3
+        pSys.GDispHi(EGRAPH.DB) = False           'ch4
+        pSys.GDispHi(EGRAPH.COUNTS) = False           'ch5
+        pSys.GDispLo(EGRAPH.AMPLITUDE) = 0               'ch1 Old=1
+        pSys.GDispLo(EGRAPH.ENERGY) = 1               'ch2
+        pSys.GDispLo(EGRAPH.RMS) = 0               'ch3
+        pSys.GDispLo(EGRAPH.DB) = 0               'ch4
+        pSys.GDispLo(EGRAPH.COUNTS) = 0               'ch5
         pSys.GLine = 0
         pSys.BackColor = Color.White
         pSys.ScaleColor = Color.Gray

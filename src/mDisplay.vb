@@ -61,16 +61,16 @@ Module mDisplay
 
         ' -1 marks "no previous point", so GraphUpdate starts each trace at the current position
         ' instead of drawing from a stale point.
-        lastDrawx(0) = -1        '最後に描画した位置
-        lastDrawx(1) = -1        '最後に描画した位置
-        lastDrawx(2) = -1        '最後に描画した位置
-        lastDrawx(3) = -1        '最後に描画した位置
-        lastDrawx(4) = -1        '最後に描画した位置
-        lastDrawy(0) = -1
-        lastDrawy(1) = -1
-        lastDrawy(2) = -1
-        lastDrawy(3) = -1
-        lastDrawy(4) = -1
+        lastDrawx(EGRAPH.AMPLITUDE) = -1        '最後に描画した位置
+        lastDrawx(EGRAPH.ENERGY) = -1        '最後に描画した位置
+        lastDrawx(EGRAPH.RMS) = -1        '最後に描画した位置
+        lastDrawx(EGRAPH.DB) = -1        '最後に描画した位置
+        lastDrawx(EGRAPH.COUNTS) = -1        '最後に描画した位置
+        lastDrawy(EGRAPH.AMPLITUDE) = -1
+        lastDrawy(EGRAPH.ENERGY) = -1
+        lastDrawy(EGRAPH.RMS) = -1
+        lastDrawy(EGRAPH.DB) = -1
+        lastDrawy(EGRAPH.COUNTS) = -1
         fMeasFlag = True
         ' Nothing means not yet received. The task fills these and they are read only after it has
         ' completed.
@@ -334,7 +334,7 @@ Module mDisplay
 
             ' Pixels moved per update. For example, xmax 600, MAXVALUE(5) 60 and dReduction 20
             ' give 600/60000*20 = 0.2 px.
-            xsft = xmax / (mApp.pSys.MAXVALUE(5) * 1000) * dReduction
+            xsft = xmax / (mApp.pSys.MAXVALUE(mApp.EGRAPH.TIME) * 1000) * dReduction
 
             XPos = XPos + xsft                       '０POSから現在のPOSを求める
             ' Past the right edge the grid is redrawn and plotting restarts at x=0. Because
@@ -345,134 +345,134 @@ Module mDisplay
             End If
 
             ''-----ENERGY 追加------
-            mVal_int = gData(4) * ymax / (pSys.MAXVALUE(4))   '描画範囲に収まるように処理
+            mVal_int = gData(EGRAPH.COUNTS) * ymax / (pSys.MAXVALUE(EGRAPH.COUNTS))   '描画範囲に収まるように処理
 
             If mVal_int >= ymax Then mVal_int = ymax
             ' Keeps a zero value 3 px above the bottom edge so it stays visible.
             If mVal_int < 3 Then mVal_int = 3             '最小点を作る
             ' Starts a new segment after a wrap or after DisplayGraph has reset the point to -1.
-            If lastDrawx(4) > XPos Or lastDrawy(4) < 0 Then
-                lastDrawx(4) = XPos
-                lastDrawy(4) = ymax - mVal_int
+            If lastDrawx(EGRAPH.COUNTS) > XPos Or lastDrawy(EGRAPH.COUNTS) < 0 Then
+                lastDrawx(EGRAPH.COUNTS) = XPos
+                lastDrawy(EGRAPH.COUNTS) = ymax - mVal_int
             End If
             '描画
             SyncLock (GraphLock)
                 ' Hi and Lo areas each have their own per-trace visibility.
-                If pSys.GDispHi(4) Then
+                If pSys.GDispHi(EGRAPH.COUNTS) Then
                     ' GLine 0 joins points with lines; any other value draws 3x3 squares.
                     If pSys.GLine = 0 Then
-                        gAreaHi.DrawLine(New Pen(pSys.GColor(4), 2), lastDrawx(4), lastDrawy(4), XPos, (ymax - mVal_int))  '描画
+                        gAreaHi.DrawLine(New Pen(pSys.GColor(EGRAPH.COUNTS), 2), lastDrawx(EGRAPH.COUNTS), lastDrawy(EGRAPH.COUNTS), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(4)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.COUNTS)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
-                If pSys.GDispLo(4) Then
+                If pSys.GDispLo(EGRAPH.COUNTS) Then
                     If pSys.GLine = 0 Then
-                        gAreaLo.DrawLine(New Pen(pSys.GColor(4), 2), lastDrawx(4), lastDrawy(4), XPos, (ymax - mVal_int))  '描画
+                        gAreaLo.DrawLine(New Pen(pSys.GColor(EGRAPH.COUNTS), 2), lastDrawx(EGRAPH.COUNTS), lastDrawy(EGRAPH.COUNTS), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(4)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.COUNTS)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
             End SyncLock
 
             '---------------------
-            lastDrawx(4) = XPos
-            lastDrawy(4) = (ymax - mVal_int)
+            lastDrawx(EGRAPH.COUNTS) = XPos
+            lastDrawy(EGRAPH.COUNTS) = (ymax - mVal_int)
 
             ''-----Rise-Time 追加------
-            mVal_int = gData(2) * ymax / (pSys.MAXVALUE(2))   '描画範囲に収まるように処理
+            mVal_int = gData(EGRAPH.RMS) * ymax / (pSys.MAXVALUE(EGRAPH.RMS))   '描画範囲に収まるように処理
 
             If mVal_int >= ymax Then mVal_int = ymax
             If mVal_int < 3 Then mVal_int = 3             '最小点を作る
-            If lastDrawx(2) > XPos Or lastDrawy(2) < 0 Then
-                lastDrawx(2) = XPos
-                lastDrawy(2) = ymax - mVal_int
+            If lastDrawx(EGRAPH.RMS) > XPos Or lastDrawy(EGRAPH.RMS) < 0 Then
+                lastDrawx(EGRAPH.RMS) = XPos
+                lastDrawy(EGRAPH.RMS) = ymax - mVal_int
             End If
             '描画
             SyncLock (GraphLock)
-                If pSys.GDispHi(2) Then
+                If pSys.GDispHi(EGRAPH.RMS) Then
                     If pSys.GLine = 0 Then
-                        gAreaHi.DrawLine(New Pen(pSys.GColor(2), 2), lastDrawx(2), lastDrawy(2), XPos, (ymax - mVal_int))  '描画
+                        gAreaHi.DrawLine(New Pen(pSys.GColor(EGRAPH.RMS), 2), lastDrawx(EGRAPH.RMS), lastDrawy(EGRAPH.RMS), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(2)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.RMS)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
-                If pSys.GDispLo(2) Then
+                If pSys.GDispLo(EGRAPH.RMS) Then
                     If pSys.GLine = 0 Then
-                        gAreaLo.DrawLine(New Pen(pSys.GColor(2), 2), lastDrawx(2), lastDrawy(2), XPos, (ymax - mVal_int))  '描画
+                        gAreaLo.DrawLine(New Pen(pSys.GColor(EGRAPH.RMS), 2), lastDrawx(EGRAPH.RMS), lastDrawy(EGRAPH.RMS), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(2)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.RMS)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
             End SyncLock
 
             '---------------------
-            lastDrawx(2) = XPos
-            lastDrawy(2) = (ymax - mVal_int)
+            lastDrawx(EGRAPH.RMS) = XPos
+            lastDrawy(EGRAPH.RMS) = (ymax - mVal_int)
 
             ''-----RMS 追加------
-            mVal_int = gData(1) * ymax / (pSys.MAXVALUE(1))   '描画範囲に収まるように処理
+            mVal_int = gData(EGRAPH.ENERGY) * ymax / (pSys.MAXVALUE(EGRAPH.ENERGY))   '描画範囲に収まるように処理
 
             If mVal_int >= ymax Then mVal_int = ymax
             If mVal_int < 3 Then mVal_int = 3             '最小点を作る
-            If lastDrawx(1) > XPos Or lastDrawy(1) < 0 Then
-                lastDrawx(1) = XPos
-                lastDrawy(1) = ymax - mVal_int
+            If lastDrawx(EGRAPH.ENERGY) > XPos Or lastDrawy(EGRAPH.ENERGY) < 0 Then
+                lastDrawx(EGRAPH.ENERGY) = XPos
+                lastDrawy(EGRAPH.ENERGY) = ymax - mVal_int
             End If
             '描画
             SyncLock (GraphLock)
-                If pSys.GDispHi(1) Then
+                If pSys.GDispHi(EGRAPH.ENERGY) Then
                     If pSys.GLine = 0 Then
-                        gAreaHi.DrawLine(New Pen(pSys.GColor(1), 2), lastDrawx(1), lastDrawy(1), XPos, (ymax - mVal_int))  '描画
+                        gAreaHi.DrawLine(New Pen(pSys.GColor(EGRAPH.ENERGY), 2), lastDrawx(EGRAPH.ENERGY), lastDrawy(EGRAPH.ENERGY), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(1)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.ENERGY)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
-                If pSys.GDispLo(1) Then
+                If pSys.GDispLo(EGRAPH.ENERGY) Then
                     If pSys.GLine = 0 Then
-                        gAreaLo.DrawLine(New Pen(pSys.GColor(1), 2), lastDrawx(1), lastDrawy(1), XPos, (ymax - mVal_int))  '描画
+                        gAreaLo.DrawLine(New Pen(pSys.GColor(EGRAPH.ENERGY), 2), lastDrawx(EGRAPH.ENERGY), lastDrawy(EGRAPH.ENERGY), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(1)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.ENERGY)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
             End SyncLock
 
             '---------------------
-            lastDrawx(1) = XPos
-            lastDrawy(1) = (ymax - mVal_int)
+            lastDrawx(EGRAPH.ENERGY) = XPos
+            lastDrawy(EGRAPH.ENERGY) = (ymax - mVal_int)
 
             ''-----振幅追加------
-            mVal_int = gData(0) * ymax / (pSys.MAXVALUE(0))   '描画範囲に収まるように処理
+            mVal_int = gData(EGRAPH.AMPLITUDE) * ymax / (pSys.MAXVALUE(EGRAPH.AMPLITUDE))   '描画範囲に収まるように処理
 
             If mVal_int >= ymax Then mVal_int = ymax
             If mVal_int < 3 Then mVal_int = 3             '最小点を作る
-            If lastDrawx(0) > XPos Or lastDrawy(0) < 0 Then
-                lastDrawx(0) = XPos
-                lastDrawy(0) = ymax - mVal_int
+            If lastDrawx(EGRAPH.AMPLITUDE) > XPos Or lastDrawy(EGRAPH.AMPLITUDE) < 0 Then
+                lastDrawx(EGRAPH.AMPLITUDE) = XPos
+                lastDrawy(EGRAPH.AMPLITUDE) = ymax - mVal_int
             End If
 
 
             '描画
             SyncLock (GraphLock)
-                If pSys.GDispHi(0) Then
+                If pSys.GDispHi(EGRAPH.AMPLITUDE) Then
                     If pSys.GLine = 0 Then
-                        gAreaHi.DrawLine(New Pen(pSys.GColor(0), 2), lastDrawx(0), lastDrawy(0), XPos, (ymax - mVal_int))  '描画
+                        gAreaHi.DrawLine(New Pen(pSys.GColor(EGRAPH.AMPLITUDE), 2), lastDrawx(EGRAPH.AMPLITUDE), lastDrawy(EGRAPH.AMPLITUDE), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(0)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaHi.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.AMPLITUDE)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
-                If pSys.GDispLo(0) Then
+                If pSys.GDispLo(EGRAPH.AMPLITUDE) Then
                     If pSys.GLine = 0 Then
-                        gAreaLo.DrawLine(New Pen(pSys.GColor(0), 2), lastDrawx(0), lastDrawy(0), XPos, (ymax - mVal_int))  '描画
+                        gAreaLo.DrawLine(New Pen(pSys.GColor(EGRAPH.AMPLITUDE), 2), lastDrawx(EGRAPH.AMPLITUDE), lastDrawy(EGRAPH.AMPLITUDE), XPos, (ymax - mVal_int))  '描画
                     Else
-                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(0)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
+                        gAreaLo.FillRectangle(New SolidBrush(pSys.GColor(EGRAPH.AMPLITUDE)), XPos, (ymax - mVal_int), WidthMM, WidthMM)
                     End If
                 End If
             End SyncLock
 
             '---------------------
-            lastDrawx(0) = XPos
-            lastDrawy(0) = (ymax - mVal_int)
+            lastDrawx(EGRAPH.AMPLITUDE) = XPos
+            lastDrawy(EGRAPH.AMPLITUDE) = (ymax - mVal_int)
 
             ' Clearing before the flag leaves no stale values for the next sample.
             Array.Clear(gData, 0, gData.Length)

@@ -169,10 +169,10 @@ Module mFpga
 
             ptr += 4
             ' Peaks only ever rise here; index 3 is not touched in the 1 ms path.
-            If mApp.gData(0) < rAmp Then mApp.gData(0) = rAmp
-            If mApp.gData(1) < rEng Then mApp.gData(1) = rEng
-            If mApp.gData(2) < rRms Then mApp.gData(2) = rRms
-            If mApp.gData(4) < rCounts Then mApp.gData(4) = rCounts
+            If mApp.gData(mApp.EGRAPH.AMPLITUDE) < rAmp Then mApp.gData(mApp.EGRAPH.AMPLITUDE) = rAmp
+            If mApp.gData(mApp.EGRAPH.ENERGY) < rEng Then mApp.gData(mApp.EGRAPH.ENERGY) = rEng
+            If mApp.gData(mApp.EGRAPH.RMS) < rRms Then mApp.gData(mApp.EGRAPH.RMS) = rRms
+            If mApp.gData(mApp.EGRAPH.COUNTS) < rCounts Then mApp.gData(mApp.EGRAPH.COUNTS) = rCounts
             If True = mApp.DataSaveFlag And mApp.pSys.MeasurementTrigger = MeasTrigger.PC Then
                 If rLogging Then LogData.AddLogData()
             End If
@@ -277,11 +277,11 @@ Module mFpga
         rCounts = rCounts * 256 + rsp(ptr + 3)
 
         ptr += 4
-        If mApp.gData(0) < rAmp Then mApp.gData(0) = rAmp
-        If mApp.gData(1) < rEng Then mApp.gData(1) = rEng
-        If mApp.gData(2) < rRms Then mApp.gData(2) = rRms
-        If mApp.gData(4) < rCounts Then mApp.gData(4) = rCounts
-        If mApp.gData(3) < rAmpdB Then mApp.gData(3) = rAmpdB
+        If mApp.gData(mApp.EGRAPH.AMPLITUDE) < rAmp Then mApp.gData(mApp.EGRAPH.AMPLITUDE) = rAmp
+        If mApp.gData(mApp.EGRAPH.ENERGY) < rEng Then mApp.gData(mApp.EGRAPH.ENERGY) = rEng
+        If mApp.gData(mApp.EGRAPH.RMS) < rRms Then mApp.gData(mApp.EGRAPH.RMS) = rRms
+        If mApp.gData(mApp.EGRAPH.COUNTS) < rCounts Then mApp.gData(mApp.EGRAPH.COUNTS) = rCounts
+        If mApp.gData(mApp.EGRAPH.DB) < rAmpdB Then mApp.gData(mApp.EGRAPH.DB) = rAmpdB
         mApp.DataReadFlag = True             'set new data read flag
         If slct <> 0 AndAlso mApp.pSys.SelectNo <> slct Then
             mApp.pSys.SelectNo = slct

@@ -26,38 +26,38 @@ Namespace AppSettings
 
                 ' Index 5 holds the time span of the graph in seconds, stored under the "time"
                 ' key.
-                .MAXVALUE(5) = 15 ' 15sec
+                .MAXVALUE(EGRAPH.TIME) = 15 ' 15sec
                 .BackColor = Color.White
                 .ScaleColor = Color.Gray
                 .GLine = 0
 
-                .MAXVALUE(0) = VOLTMAX ' AMP 5000mV
-                .GColor(0) = Color.Blue
-                .GDispHi(0) = 1
-                .GDispLo(0) = 0
+                .MAXVALUE(EGRAPH.AMPLITUDE) = VOLTMAX ' AMP 5000mV
+                .GColor(EGRAPH.AMPLITUDE) = Color.Blue
+                .GDispHi(EGRAPH.AMPLITUDE) = 1
+                .GDispLo(EGRAPH.AMPLITUDE) = 0
 
-                .MAXVALUE(1) = 10000000.0R ' ENE 10000000
-                .GColor(1) = Color.Red
-                .GDispHi(1) = 0
-                .GDispLo(1) = 1 ' Hide
+                .MAXVALUE(EGRAPH.ENERGY) = 10000000.0R ' ENE 10000000
+                .GColor(EGRAPH.ENERGY) = Color.Red
+                .GDispHi(EGRAPH.ENERGY) = 0
+                .GDispLo(EGRAPH.ENERGY) = 1 ' Hide
 
-                .MAXVALUE(2) = 2500   ' RMS 2500
-                .GColor(2) = Color.Green
-                .GDispHi(2) = 0
-                .GDispLo(2) = 0
+                .MAXVALUE(EGRAPH.RMS) = 2500   ' RMS 2500
+                .GColor(EGRAPH.RMS) = Color.Green
+                .GDispHi(EGRAPH.RMS) = 0
+                .GDispLo(EGRAPH.RMS) = 0
 
-                .MAXVALUE(4) = 2000 ' CNT 2000
-                .GColor(4) = Color.Cyan
-                .GDispHi(4) = 0
-                .GDispLo(4) = 0
+                .MAXVALUE(EGRAPH.COUNTS) = 2000 ' CNT 2000
+                .GColor(EGRAPH.COUNTS) = Color.Cyan
+                .GDispHi(EGRAPH.COUNTS) = 0
+                .GDispLo(EGRAPH.COUNTS) = 0
 
                 ' eng max counts 
-                .MAXCOUNTS(0) = .MAXVALUE(4)
+                .MAXCOUNTS(0) = .MAXVALUE(EGRAPH.COUNTS)
                 ' Must run after MAXVALUE(1) and MAXVALUE(4) are set. For step 2 the energy limit
                 ' is 10000000 × 20 = 200000000 and the count limit is 2000 × 20 = 40000.
                 For i = 0 To 15
-                    .MAXENERGY(i) = .MAXVALUE(1) * GRAPH_COEF(i)
-                    .MAXCOUNTS(i) = .MAXVALUE(4) * GRAPH_COEF(i)
+                    .MAXENERGY(i) = .MAXVALUE(EGRAPH.ENERGY) * GRAPH_COEF(i)
+                    .MAXCOUNTS(i) = .MAXVALUE(EGRAPH.COUNTS) * GRAPH_COEF(i)
                 Next
 
 
@@ -101,7 +101,7 @@ Namespace AppSettings
                         Case "myport" : pSys.ConnectMyPort = Val(value)
 
                         Case "screen" : pSys.Screen = Val(value)
-                        Case "time" : pSys.MAXVALUE(5) = Val(value)
+                        Case "time" : pSys.MAXVALUE(EGRAPH.TIME) = Val(value)
                         ' Colours are stored as the signed integer from ToArgb, so white is -1. A
                         ' non-numeric value makes CInt throw, and the Catch below leaves the
                         ' colour unchanged.
@@ -109,27 +109,27 @@ Namespace AppSettings
                         Case "color_sc" : pSys.ScaleColor = Color.FromArgb(CInt(value))
                         Case "draw_type" : pSys.GLine = Val(value)
 
-                        Case "amp_max" : pSys.MAXVALUE(0) = Val(value) ' AMP 5000mV
-                        Case "amp_color" : pSys.GColor(0) = Color.FromArgb(CInt(value))
-                        Case "amp_disp_hi" : pSys.GDispHi(0) = Val(value)
-                        Case "amp_disp_lo" : pSys.GDispLo(0) = Val(value)
+                        Case "amp_max" : pSys.MAXVALUE(EGRAPH.AMPLITUDE) = Val(value) ' AMP 5000mV
+                        Case "amp_color" : pSys.GColor(EGRAPH.AMPLITUDE) = Color.FromArgb(CInt(value))
+                        Case "amp_disp_hi" : pSys.GDispHi(EGRAPH.AMPLITUDE) = Val(value)
+                        Case "amp_disp_lo" : pSys.GDispLo(EGRAPH.AMPLITUDE) = Val(value)
 
                         ' Reading eng_max or cnt_max does not recompute the per-step limits. Those
                         ' come only from the eng{i}_max and cnt{i}_max keys.
-                        Case "eng_max" : pSys.MAXVALUE(1) = Val(value)
-                        Case "eng_color" : pSys.GColor(1) = Color.FromArgb(CInt(value))
-                        Case "eng_disp_hi" : pSys.GDispHi(1) = Val(value)
-                        Case "eng_disp_lo" : pSys.GDispLo(1) = Val(value)
+                        Case "eng_max" : pSys.MAXVALUE(EGRAPH.ENERGY) = Val(value)
+                        Case "eng_color" : pSys.GColor(EGRAPH.ENERGY) = Color.FromArgb(CInt(value))
+                        Case "eng_disp_hi" : pSys.GDispHi(EGRAPH.ENERGY) = Val(value)
+                        Case "eng_disp_lo" : pSys.GDispLo(EGRAPH.ENERGY) = Val(value)
 
-                        Case "rms_max" : pSys.MAXVALUE(2) = Val(value) ' RMS 2500mV
-                        Case "rms_color" : pSys.GColor(2) = Color.FromArgb(CInt(value))
-                        Case "rms_disp_hi" : pSys.GDispHi(2) = Val(value)
-                        Case "rms_disp_lo" : pSys.GDispLo(2) = Val(value)
+                        Case "rms_max" : pSys.MAXVALUE(EGRAPH.RMS) = Val(value) ' RMS 2500mV
+                        Case "rms_color" : pSys.GColor(EGRAPH.RMS) = Color.FromArgb(CInt(value))
+                        Case "rms_disp_hi" : pSys.GDispHi(EGRAPH.RMS) = Val(value)
+                        Case "rms_disp_lo" : pSys.GDispLo(EGRAPH.RMS) = Val(value)
 
-                        Case "cnt_max" : pSys.MAXVALUE(4) = Val(value) ' CNT 2000
-                        Case "cnt_color" : pSys.GColor(4) = Color.FromArgb(CInt(value))
-                        Case "cnt_disp_hi" : pSys.GDispHi(4) = Val(value)
-                        Case "cnt_disp_lo" : pSys.GDispLo(4) = Val(value)
+                        Case "cnt_max" : pSys.MAXVALUE(EGRAPH.COUNTS) = Val(value) ' CNT 2000
+                        Case "cnt_color" : pSys.GColor(EGRAPH.COUNTS) = Color.FromArgb(CInt(value))
+                        Case "cnt_disp_hi" : pSys.GDispHi(EGRAPH.COUNTS) = Val(value)
+                        Case "cnt_disp_lo" : pSys.GDispLo(EGRAPH.COUNTS) = Val(value)
 
                         Case "sensor_freq" : pSys.SensorFreq = Val(value)
 
@@ -165,30 +165,30 @@ Namespace AppSettings
 
             buf.Add("[graph]")
             buf.Add($"screen={pSys.Screen}")
-            buf.Add($"time={pSys.MAXVALUE(5)}")
+            buf.Add($"time={pSys.MAXVALUE(EGRAPH.TIME)}")
             buf.Add($"color_bg={pSys.BackColor.ToArgb()}")
             buf.Add($"color_sc={pSys.ScaleColor.ToArgb()}")
             buf.Add($"draw_type={pSys.GLine}")
 
-            buf.Add($"amp_max={pSys.MAXVALUE(0)}") ' AMP 5000mV
-            buf.Add($"amp_color={pSys.GColor(0).ToArgb()}")
-            buf.Add($"amp_disp_hi={pSys.GDispHi(0)}")
-            buf.Add($"amp_disp_lo={pSys.GDispLo(0)}")
+            buf.Add($"amp_max={pSys.MAXVALUE(EGRAPH.AMPLITUDE)}") ' AMP 5000mV
+            buf.Add($"amp_color={pSys.GColor(EGRAPH.AMPLITUDE).ToArgb()}")
+            buf.Add($"amp_disp_hi={pSys.GDispHi(EGRAPH.AMPLITUDE)}")
+            buf.Add($"amp_disp_lo={pSys.GDispLo(EGRAPH.AMPLITUDE)}")
 
-            buf.Add($"eng_max={pSys.MAXVALUE(1)}")
-            buf.Add($"eng_color={pSys.GColor(1).ToArgb()}")
-            buf.Add($"eng_disp_hi={pSys.GDispHi(1)}")
-            buf.Add($"eng_disp_lo={pSys.GDispLo(1)}")
+            buf.Add($"eng_max={pSys.MAXVALUE(EGRAPH.ENERGY)}")
+            buf.Add($"eng_color={pSys.GColor(EGRAPH.ENERGY).ToArgb()}")
+            buf.Add($"eng_disp_hi={pSys.GDispHi(EGRAPH.ENERGY)}")
+            buf.Add($"eng_disp_lo={pSys.GDispLo(EGRAPH.ENERGY)}")
 
-            buf.Add($"rms_max={pSys.MAXVALUE(2)}") ' RMS 2500
-            buf.Add($"rms_color={pSys.GColor(2).ToArgb()}")
-            buf.Add($"rms_disp_hi={pSys.GDispHi(2)}")
-            buf.Add($"rms_disp_lo={pSys.GDispLo(2)}")
+            buf.Add($"rms_max={pSys.MAXVALUE(EGRAPH.RMS)}") ' RMS 2500
+            buf.Add($"rms_color={pSys.GColor(EGRAPH.RMS).ToArgb()}")
+            buf.Add($"rms_disp_hi={pSys.GDispHi(EGRAPH.RMS)}")
+            buf.Add($"rms_disp_lo={pSys.GDispLo(EGRAPH.RMS)}")
 
-            buf.Add($"cnt_max={pSys.MAXVALUE(4)}") ' CNT 2000
-            buf.Add($"cnt_color={pSys.GColor(4).ToArgb()}")
-            buf.Add($"cnt_disp_hi={pSys.GDispHi(4)}")
-            buf.Add($"cnt_disp_lo={pSys.GDispLo(4)}")
+            buf.Add($"cnt_max={pSys.MAXVALUE(EGRAPH.COUNTS)}") ' CNT 2000
+            buf.Add($"cnt_color={pSys.GColor(EGRAPH.COUNTS).ToArgb()}")
+            buf.Add($"cnt_disp_hi={pSys.GDispHi(EGRAPH.COUNTS)}")
+            buf.Add($"cnt_disp_lo={pSys.GDispLo(EGRAPH.COUNTS)}")
 
             buf.Add($"sensor_freq={pSys.SensorFreq}")
             ' Writes all 16 per-step limits so Load restores them exactly instead of deriving them
